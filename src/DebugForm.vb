@@ -1,0 +1,6 @@
+''' <summary>
+''' No code of its own; output goes into DebugTextBox.
+''' </summary>
+Public Class DebugForm
+
+End Class
