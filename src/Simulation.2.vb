@@ -215,6 +215,11 @@ Partial Public Class Simulation
         AnimateTimer.Interval = 250
         AnimateTimer.Enabled = True
 
+        ' Under Mono the window is mapped only after Load returns, which main_Engine prevents;
+        ' hiding and showing it again maps it now.
+        Me.Hide()
+        Me.Show()
+
         ' Control stays inside this loop until ExitSimulation is set, so Load does not return and
         ' the lines after it run only once the loop has ended.
         Call main_Engine()

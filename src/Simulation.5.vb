@@ -5,8 +5,6 @@ Partial Public Class Simulation
 
 
 
-    Public firm_CommonStock() As Double
-    Public firm_IssuedEquityThisTurn() As Boolean
 
     'AI settings
 

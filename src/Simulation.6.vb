@@ -211,7 +211,7 @@ Partial Public Class Simulation
                             ElseIf ai_Pro_PosCBA(i, firm_Project_Xlocation(listOfMyProjects(cnt)), firm_Project_Ylocation(listOfMyProjects(cnt))) = False Then 'no neg change in one year, but later!
                                 If firm_Cash(i) > ai_CashCshn(i) + ai_BudgetProOnsh + ai_CashExpThisturn + cashflows_ChangeRecent(i) * -1 Then
                                     If ai_Pro_PosCBA5Y(i, firm_Project_Xlocation(listOfMyProjects(cnt)), firm_Project_Ylocation(listOfMyProjects(cnt))) Then
-                                        generateMsg("5y", 99999)
+                                        generateMsg("5y", listOfMyProjects(cnt))
                                     End If
                                 End If
                             End If

@@ -3,8 +3,6 @@ Partial Public Class Simulation
 
     'Projects
 
-    Public firm_Equity() As Double
-    Public firm_RetainedEarnings() As Double
 
     'Balance Sheet Variables
 
@@ -60,6 +58,38 @@ Partial Public Class Simulation
         Else
             Return False
         End If
+    End Function
+    ''' <summary>
+    ''' The five-year form of ai_Pro_PosCBA: over 20 quarters, the risk-scaled revenue must exceed
+    ''' the fees, HR cost and lifting cost, with the output ramping up over the first 8 quarters,
+    ''' holding until the plateau ends and then decaying, as executePro computes it.
+    ''' </summary>
+    Public Function ai_Pro_PosCBA5Y(firm As Integer, x As Integer, y As Integer) As Boolean
+        Dim dist As Integer = cityDistanceFrom(x, y)
+        Dim r As Double = 1 - (ai_RiskAppetite(firm) * 0.04)
+        Dim fees, lift, price, rate, costs, flows As Double
+        If land_Deposit_type(x, y) <> 1 And land_Deposit_type(x, y) <> 2 Then Return False
+        fees = (lndUseFeeBcost - (dist * lndUseFeeIcost)) * productionConsignmentFeeMultiple
+        If land_Type(x, y) = 4 Then
+            fees += proHRBcostOffsh + (3 * proHRIcostOffsh)
+            lift = If(land_Deposit_type(x, y) = 1, liftCostOffshore, liftCostOffShoreGas)
+        Else
+            fees += proHRBcostOnsh + (3 * proHRIcostOnsh)
+            lift = If(land_Deposit_type(x, y) = 1, liftCostOnshore, liftCostOnshoreGas)
+        End If
+        ' Oil deposits also earn the gas by-product, as in ai_Pro_PosCBA.
+        price = If(land_Deposit_type(x, y) = 1, oilPrice + natGasbyprodRatio * gasPrice, gasPrice)
+        For q = 1 To 20
+            rate = land_Deposit_rate(x, y)
+            If q <= 8 Then
+                rate = rate / 8 * q
+            ElseIf q > land_Deposit_plateau(x, y) + 8 Then
+                rate = rate * Math.Exp(-land_Deposit_decay(x, y) / 100 * (q - 8))
+            End If
+            flows += rate * r * price * 91
+            costs += fees + (lift * 91 * rate)
+        Next
+        Return flows > costs
     End Function
     ''' <summary>
     ''' Opens a production project in a fresh slot. Land type 4 gives project type 6 with offshore

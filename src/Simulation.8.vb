@@ -7,10 +7,7 @@ Imports System.Windows.Forms
 Partial Public Class Simulation
     Inherits System.Windows.Forms.Form
 
-    Public firm_WACC_History As Object(,)
 
-    Public firm_Marketcap_History As Object(,)
-    Public firm_g_History As Object(,)
 
 
     ''' <summary>
@@ -290,6 +287,28 @@ Partial Public Class Simulation
 
         Next
 
+    End Sub
+
+    ''' <summary>
+    ''' In debug mode, writes msg for each firm from firstFirm to lastFirm by stepFirm, except
+    ''' exceptFirm, to the debug output, newest first as valuateFirms writes it.
+    ''' </summary>
+    Public Sub AppliedToFirms(ByVal firstFirm As Integer, ByVal lastFirm As Integer, ByVal stepFirm As Integer, Optional ByVal exceptFirm As Integer = 0, Optional ByVal msg As String = "")
+        If debugMode = False Then Exit Sub
+        For f = firstFirm To lastFirm Step stepFirm
+            If f <> exceptFirm Then DebugForm.DebugTextBox.Text = "'" & firm_Ticker(f) & "'," & msg & vbCrLf & DebugForm.DebugTextBox.Text
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Clears last quarter's weather and places a few events for the new quarter. An event's value
+    ''' is its row in weather.png.
+    ''' </summary>
+    Public Sub generate_Weather()
+        Array.Clear(land_WeatherEvent, 0, land_WeatherEvent.Length)
+        For i = 1 To Rand(1, 10)
+            land_WeatherEvent(Rand(1, lx), Rand(1, ly)) = Rand(1, 3)
+        Next
     End Sub
 
     ''' <summary>
