@@ -1,0 +1,83 @@
+Imports System.Reflection
+Imports System.Threading
+Imports WindowsApplication1
+
+''' <summary>
+''' Runs each test's play on a thread of its own, so it gets fresh default form instances, and
+''' answers each message box, keeping its text in Messages.
+''' </summary>
+Module Game
+
+    Public Messages As New List(Of String)
+
+    Function Forms() As WindowsApplication1.My.MyProject.MyForms
+        Return WindowsApplication1.My.MyProject.Forms
+    End Function
+
+    Function Sim() As Simulation
+        Return WindowsApplication1.My.MyProject.Forms.Simulation
+    End Function
+
+    Sub Play(ByVal body As Action)
+        Dim failure As Exception = Nothing
+        Dim t As New Thread(Sub()
+                                Dim answer As New System.Windows.Forms.Timer With {.Interval = 20}
+                                AddHandler answer.Tick, AddressOf AnswerBoxes
+                                answer.Start()
+                                Try
+                                    body()
+                                Catch ex As Exception
+                                    failure = ex
+                                End Try
+                                answer.Stop()
+                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                    f.Dispose()
+                                Next
+                            End Sub)
+        Messages.Clear()
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        t.Join()
+        If failure IsNot Nothing Then Throw New Exception("Play failed", failure)
+    End Sub
+
+    Private Sub AnswerBoxes(sender As Object, e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If f.GetType().Name = "MessageBoxForm" Then
+                Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                f.Close()
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Starts a game as the player does: the main menu's New Simulation button, the firm's name,
+    ''' ticker and paint scheme, then Start. The map's engine loop is left once its title is set.
+    ''' </summary>
+    Function NewGame(Optional ByVal scheme As String = "Green") As Simulation
+        Dim leave As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler leave.Tick, Sub()
+                                   If Sim().Text.StartsWith("Wildcatter -") Then
+                                       leave.Stop()
+                                       Sim().ExitSimulation = True
+                                   End If
+                               End Sub
+        Forms.MainMenu.Show()
+        Forms.MainMenu.NewSimulationButton.PerformClick()
+        Forms.NewSimulation.UserFirmName.Text = "Acme Oil"
+        Forms.NewSimulation.UserTickerSymbol.Text = "ACM"
+        Forms.NewSimulation.UserPaintScheme.Text = scheme
+        leave.Start()
+        Forms.NewSimulation.StartButton.PerformClick()
+        Return Sim()
+    End Function
+
+    Function Run(ByVal name As String, ParamArray args() As Object) As Object
+        Try
+            Return GetType(Simulation).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(Sim(), args)
+        Catch ex As TargetInvocationException
+            Throw ex.InnerException
+        End Try
+    End Function
+
+End Module
