@@ -70,7 +70,7 @@ Public Class FinancialStatementsForm
             Case 3
                 str3 = str3 + "September 30, " + Convert.ToString(Simulation.simulation_Year) + " Q3"
             Case 4
-                str3 = str3 + " December 31, " + Convert.ToString(Simulation.simulation_Year - 1) + " Q4"
+                str3 = str3 + " December 31, " + Convert.ToString(Simulation.simulation_Year) + " Q4"
         End Select
         descStringArray(1) = "Current Assets"
         amtStringArray(1) = ""
@@ -227,7 +227,7 @@ Public Class FinancialStatementsForm
             Case 3
                 str3 = str3 + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
             Case 4
-                str3 = str3 + Convert.ToString(Simulation.simulation_Year - 1) + " Q" + Convert.ToString(quarter)
+                str3 = str3 + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
         End Select
         descStringArray(1) = "Net Income"
         amtStringArray(1) = String.Format("{0:#,#}", Simulation.incomeStatement_NetIncome(Simulation.firm_User))
@@ -323,7 +323,7 @@ Public Class FinancialStatementsForm
             Case 3
                 str3 = str3 + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
             Case 4
-                str3 = str3 + Convert.ToString(Simulation.simulation_Year - 1) + " Q" + Convert.ToString(quarter)
+                str3 = str3 + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
         End Select
         descStr(1) = "Revenue"
         amtStr(1) = String.Format("{0:#,#}", Simulation.incomeStatement_Revenue(Simulation.firm_User))

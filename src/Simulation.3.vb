@@ -518,10 +518,14 @@ Partial Public Class Simulation
                 animateFrame = animateFrame + 1
         End Select
 
-        ' With autorun on, every tick ends a turn, so the timer interval sets the turn speed.
-        If autorun Then
+        ' With autorun on, every tick ends a turn, so the timer interval sets the turn speed. The
+        ' timer ticks on while a turn shows a message box, and new_Turn keeps that turn from being
+        ' ended again inside itself.
+        If autorun And Not new_Turn Then
             end_TurnSequence = True
+            new_Turn = True
             simulation_End_Turn()
+            new_Turn = False
         End If
 
     End Sub
