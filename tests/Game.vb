@@ -2,6 +2,8 @@ Imports System.Reflection
 Imports System.Threading
 Imports WindowsApplication1
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Runs each test's play on a thread of its own, so it gets fresh default form instances, and
 ''' answers each message box, keeping its text in Messages.
@@ -70,6 +72,27 @@ Module Game
         leave.Start()
         Forms.NewSimulation.StartButton.PerformClick()
         Return Sim()
+    End Function
+
+    ''' <summary>Ends the quarter as Z does, then closes the statements and messages as the player does.</summary>
+    Sub EndTurn()
+        Run("simulation_End_Turn")
+        Forms.FinancialStatementsForm.Close()
+        Forms.MessagesForm.Close()
+    End Sub
+
+    Sub Press(ByVal key As Char)
+        Run("Simulation_KeyPress", Sim(), New KeyPressEventArgs(key))
+    End Sub
+
+    ''' <summary>A land sector with no city and no deposit.</summary>
+    Function PlainLand() As Drawing.Point
+        For x = 2 To Sim().lx - 1
+            For y = Sim().northTropicCircle To Sim().southTropicCircle
+                If Sim().land_Type(x, y) = 2 And Sim().land_Deposit_type(x, y) = 0 Then Return New Drawing.Point(x, y)
+            Next
+        Next
+        Throw New Exception("no plain land")
     End Function
 
     Function Run(ByVal name As String, ParamArray args() As Object) As Object
