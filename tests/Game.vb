@@ -96,8 +96,13 @@ Module Game
     End Function
 
     Function Run(ByVal name As String, ParamArray args() As Object) As Object
+        Return RunOn(Sim(), name, args)
+    End Function
+
+    ''' <summary>Calls a form's own member, a private event handler too, as its event would.</summary>
+    Function RunOn(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
         Try
-            Return GetType(Simulation).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(Sim(), args)
+            Return target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(target, args)
         Catch ex As TargetInvocationException
             Throw ex.InnerException
         End Try
