@@ -3,9 +3,10 @@ Public Class FinancialStatementsForm
     Dim obj_Book As Object
     Dim obj_Sheet As Object
     Dim descStr(0 To 50) As String, amtStr(0 To 50) As String
-    Dim BalanceSheet(0 To 50, 0 To 2) As Object
-    Dim IncomeStatement(0 To 50, 0 To 2) As Object
-    Dim CashFlowStatement(0 To 50, 0 To 2) As Object
+    ' Shared, so the last statements survive the window's disposal for an export from View Financials.
+    Shared BalanceSheet(0 To 50, 0 To 2) As Object
+    Shared IncomeStatement(0 To 50, 0 To 2) As Object
+    Shared CashFlowStatement(0 To 50, 0 To 2) As Object
 
     ''' <summary>
     ''' The Excel references are dropped on close. Excel stays open for the user because it was made
