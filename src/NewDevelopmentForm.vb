@@ -243,9 +243,9 @@ Public Class NewDevelopmentForm
             ' 8-year asset life and the /32 depreciation set when the project begins. Example:
             ' 100000 + 3 * 20000 = 160000, and 160000 / 32 gives a payment of -5000.
             Me.costAmt(4) = -1 * Math.Round((Me.eqptBaseCost + Simulation.firm_Project_Equipment_Quality(Simulation.new_Project) * Me.eqptIncCost) / (4 * 8), 2)
-            Me.leaseCost = Me.costAmt(3)
+            Me.leaseCost = Me.costAmt(4)
             Me.costDesc(5) = "Tax benifit of lease"
-            Me.costAmt(5) = Math.Abs(Math.Round(Me.costAmt(3) * Me.incTxRt, 2))
+            Me.costAmt(5) = Math.Abs(Math.Round(Me.costAmt(4) * Me.incTxRt, 2))
             Simulation.firm_Project_Quarterly_InctvCost(Simulation.new_Project) = costAmt(4) + costAmt(1)
             Me.depreciationFlow = costAmt(5)
             ' Because every entry is signed, this sum is the net quarterly flow. A negative total

@@ -53,6 +53,7 @@ Public Class NewExplorationForm
     Private pjctCurrent As Integer = Simulation.new_Project
 
     Private Sub NewExplorationForm_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        Simulation.projectReinitialize(Simulation.new_Project)
         Me.Dispose()
     End Sub
 

@@ -39,6 +39,7 @@ Public Class NewResearchForm
 
 
     Private Sub NewResearchForm_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        Simulation.projectReinitialize(Simulation.new_Project)
         Me.Dispose()
         Simulation.AnimateTimer.Enabled = True 'Reinitiate animation if it was paused for this form. 
     End Sub

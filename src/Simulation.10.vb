@@ -83,8 +83,8 @@ Partial Public Class Simulation
                         ' Book value equals cost only until the depreciation step further down
                         ' this loop first lowers it. So for an owned asset with nonzero quarterly
                         ' depreciation, the T1 amounts are booked on one pass at existence 1 and
-                        ' not again.
-                        If firm_Project_Existence(i) = 1 And firm_Project_Asset_Bookvalue(i) = firm_Project_Asset_Cost(i) Then
+                        ' not again. A leased asset has no book value and is booked at existence 1.
+                        If firm_Project_Existence(i) = 1 And (firm_Project_Asset_Bookvalue(i) = firm_Project_Asset_Cost(i) Or firm_Project_Asset_Lease(i)) Then
                             'closing period of T1
                             projectT1runs(i) += 1
                             ' T1Costs is added to cash with the same sign convention as the
@@ -121,7 +121,7 @@ Partial Public Class Simulation
                         incomeStatement_ProExpense(firm_Project_Owner(i)) += Math.Abs(firm_Project_ActQuarterly_Cost(i))
 
                     Case 7 'r&d project 'Costs and expenses go to same income statement accounts
-                        If firm_Project_Existence(i) = 1 And firm_Project_Asset_Bookvalue(i) = firm_Project_Asset_Cost(i) Then
+                        If firm_Project_Existence(i) = 1 And (firm_Project_Asset_Bookvalue(i) = firm_Project_Asset_Cost(i) Or firm_Project_Asset_Lease(i)) Then
                             projectT1runs(i) += 1
                             firm_Cash(firm_Project_Owner(i)) += firm_Project_T1Costs(i) 'increase debt levels here
                             incomeStatement_RandDExpense(firm_Project_Owner(i)) += firm_Project_T1Expenses(i) 'pay the bills

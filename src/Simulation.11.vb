@@ -452,7 +452,7 @@ Partial Public Class Simulation
     End Sub
 
     ''' <summary>
-    ''' If any one of these five forms is visible, the menu actions refuse to open another project
+    ''' If any one of these six forms is visible, the menu actions refuse to open another project
     ''' or statement window.
     ''' </summary>
     Public Function checkOpenWindows()
@@ -465,6 +465,8 @@ Partial Public Class Simulation
         ElseIf NewResearchForm.Visible = True Then
             Return True
         ElseIf NewDevelopmentForm.Visible = True Then
+            Return True
+        ElseIf NewProductionForm.Visible = True Then
             Return True
         Else
             Return False

@@ -238,7 +238,7 @@ Partial Public Class Simulation
 
         Select Case firm_Project_Type(src)
             ' For these types the equipment quality is copied but the location is not.
-            Case 1, 2, 4, 5
+            Case 1, 2, 3, 4, 5, 6
                 firm_Project_Asset_Lease(dst) = firm_Project_Asset_Lease(src)
                 firm_Project_Asset_Bookvalue(dst) = firm_Project_Asset_Bookvalue(src)
                 firm_Project_Asset_Cost(dst) = firm_Project_Asset_Cost(src)

@@ -11,6 +11,8 @@ Imports WindowsApplication1
 Module Game
 
     Public Messages As New List(Of String)
+    ''' <summary>The answer given to a Yes/No box; any other box is closed.</summary>
+    Public Answer As DialogResult = DialogResult.No
 
     Function Forms() As WindowsApplication1.My.MyProject.MyForms
         Return WindowsApplication1.My.MyProject.Forms
@@ -23,20 +25,21 @@ Module Game
     Sub Play(ByVal body As Action)
         Dim failure As Exception = Nothing
         Dim t As New Thread(Sub()
-                                Dim answer As New System.Windows.Forms.Timer With {.Interval = 20}
-                                AddHandler answer.Tick, AddressOf AnswerBoxes
-                                answer.Start()
+                                Dim closer As New System.Windows.Forms.Timer With {.Interval = 20}
+                                AddHandler closer.Tick, AddressOf AnswerBoxes
+                                closer.Start()
                                 Try
                                     body()
                                 Catch ex As Exception
                                     failure = ex
                                 End Try
-                                answer.Stop()
+                                closer.Stop()
                                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                                     f.Dispose()
                                 Next
                             End Sub)
         Messages.Clear()
+        Answer = DialogResult.No
         t.SetApartmentState(ApartmentState.STA)
         t.Start()
         t.Join()
@@ -47,7 +50,7 @@ Module Game
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If f.GetType().Name = "MessageBoxForm" Then
                 Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                f.Close()
+                If f.Controls.OfType(Of Button)().Count() = 2 Then f.DialogResult = Answer Else f.Close()
             End If
         Next
     End Sub
@@ -93,6 +96,35 @@ Module Game
             Next
         Next
         Throw New Exception("no plain land")
+    End Function
+
+    ''' <summary>Points the map cursor at a sector, as the mouse over the map does.</summary>
+    Sub Aim(ByVal p As Drawing.Point)
+        Sim().mapx = p.X - 1 : Sim().mouseX = 1
+        Sim().mapy = p.Y - 1 : Sim().mouseY = 1
+    End Sub
+
+    Function City() As Drawing.Point
+        For x = 1 To Sim().lx
+            For y = 1 To Sim().ly
+                If Sim().land_Type(x, y) = 5 Then Return New Drawing.Point(x, y)
+            Next
+        Next
+        Throw New Exception("no city")
+    End Function
+
+    ''' <summary>Puts an oil deposit on plain land, at the given depth, and returns its sector.</summary>
+    Function OilField(ByVal depth As Integer) As Drawing.Point
+        Dim p = PlainLand()
+        Dim s = Sim()
+        s.land_Deposit_type(p.X, p.Y) = 1
+        s.land_Deposit_lndDepth(p.X, p.Y) = depth
+        s.land_Deposit_feasibility(p.X, p.Y) = 0
+        s.land_Deposit_reserves(p.X, p.Y) = 100000000
+        s.land_Deposit_rate(p.X, p.Y) = 2000
+        s.land_Deposit_plateau(p.X, p.Y) = 10
+        s.land_Deposit_decay(p.X, p.Y) = 0.2
+        Return p
     End Function
 
     Function Run(ByVal name As String, ParamArray args() As Object) As Object
