@@ -26,7 +26,8 @@ Public Class ExportTests
             Assert.Equal(amt(i), CDbl(sheet.Cell(i + 1, 2)))
             Assert.Equal(amt(i), CDbl(sheet.Range(lastColumn & (i + 1)).Value))
         Next
-        Assert.Equal("=SUM(B2:B" & (rows + 1) & ")", sheet.Range("B" & (rows + 3)).Formula)
+        Dim bought = If(CStr(sheet.Cell(rows + 2, 1)) = "Asset purchase:", 1, 0)
+        Assert.Equal("=SUM(B2:B" & (rows + 1 + bought) & ")", sheet.Range("B" & (rows + 3)).Formula)
         Assert.Equal("WACC:", sheet.Range("A" & (rows + 5)).Value)
         Assert.StartsWith(",N=0,N=1,", IO.File.ReadAllLines(sheet.FileName)(0))
     End Sub
@@ -57,8 +58,9 @@ Public Class ExportTests
                  Run("DevelopmentToolStripMenuItem1_Click", s, EventArgs.Empty)
                  CostSheet(Forms.NewDevelopmentForm, "Development Project", "I")
                  Forms.NewDevelopmentForm.Close()
+                 Aim(p)
                  Run("ProductionToolStripMenuItem1_Click", s, EventArgs.Empty)
-                 CostSheet(Forms.NewProductionForm, "Production Project", "I")
+                 CostSheet(Forms.NewProductionForm, "Production Project", "Z")
              End Sub)
     End Sub
 

@@ -39,6 +39,8 @@ Module Game
                                 Next
                             End Sub)
         Messages.Clear()
+        ' The pointer waits in a corner, so that no mouse move over the map moves its cursor.
+        Cursor.Position = New Drawing.Point(0, 0)
         Answer = DialogResult.No
         t.SetApartmentState(ApartmentState.STA)
         t.Start()
