@@ -343,12 +343,12 @@ Public Class ManageProjectsForm
 
             ' Maximum is set before Minimum and Value on purpose. Raising Minimum above Maximum
             ' pulls Maximum up with it, and assigning a Value outside Minimum..Maximum throws. So
-            ' TargetDepth must lie between the current well depth and the tech-level maximum.
+            ' TargetDepth is kept between the current well depth and the tech-level maximum.
             DevDepthNumericUpDown.Maximum = CDec(maxTargetDepth)
 
             DevDepthNumericUpDown.Minimum = CDec(Simulation.land_WellDepth(Simulation.firm_Project_Xlocation(PjctVu), Simulation.firm_Project_Ylocation(PjctVu)))
 
-            DevDepthNumericUpDown.Value = CDec(Simulation.firm_Project_TargetDepth(PjctVu))
+            DevDepthNumericUpDown.Value = Math.Min(Math.Max(CDec(Simulation.firm_Project_TargetDepth(PjctVu)), DevDepthNumericUpDown.Minimum), DevDepthNumericUpDown.Maximum)
 
             wellDepthString = "Current well depth is " & Convert.ToString(Simulation.land_WellDepth(Simulation.firm_Project_Xlocation(PjctVu), Simulation.firm_Project_Ylocation(PjctVu))) & " feet.  Target Depth: "
             DevWellDepthLabel.Text = wellDepthString

@@ -113,7 +113,8 @@ Public Class RaiseCapitalForm
         If Not Simulation.firm_IssuedEquityThisTurn(Simulation.firm_User) And Simulation.firm_Share_Price(Simulation.firm_User) > 0 And Simulation.firm_MarketCap(Simulation.firm_User) > 0 Then
             StockRadioButton.Enabled = True
         End If
-
+        ' The window opens on the bond controls, so the bond option starts checked.
+        BondRadioButton.Checked = True
 
     End Sub
 

@@ -129,6 +129,24 @@ Module Game
         Return p
     End Function
 
+    ''' <summary>Right-click > New Project > Exploration on the sector, then Begin.</summary>
+    Function Explore(ByVal p As Drawing.Point) As Integer
+        Aim(p)
+        Run("ExlporationToolStripMenuItem_Click", Sim(), EventArgs.Empty)
+        Dim slot = Sim().new_Project
+        Forms.NewExplorationForm.Button2.PerformClick()
+        Return slot
+    End Function
+
+    Function Develop(ByVal p As Drawing.Point, ByVal depth As Integer) As Integer
+        Aim(p)
+        Run("DevelopmentToolStripMenuItem1_Click", Sim(), EventArgs.Empty)
+        Dim slot = Sim().new_Project
+        Forms.NewDevelopmentForm.DepthNumericUpDown.Value = depth
+        Forms.NewDevelopmentForm.Button2.PerformClick()
+        Return slot
+    End Function
+
     Function Run(ByVal name As String, ParamArray args() As Object) As Object
         Return RunOn(Sim(), name, args)
     End Function

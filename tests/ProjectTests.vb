@@ -2,24 +2,6 @@ Imports WindowsApplication1
 
 Public Class ProjectTests
 
-    ''' <summary>Right-click > New Project > Exploration on the sector, then Begin.</summary>
-    Private Shared Function Explore(ByVal p As Drawing.Point) As Integer
-        Aim(p)
-        Run("ExlporationToolStripMenuItem_Click", Sim(), EventArgs.Empty)
-        Dim slot = Sim().new_Project
-        Forms.NewExplorationForm.Button2.PerformClick()
-        Return slot
-    End Function
-
-    Private Shared Function Develop(ByVal p As Drawing.Point, ByVal depth As Integer) As Integer
-        Aim(p)
-        Run("DevelopmentToolStripMenuItem1_Click", Sim(), EventArgs.Empty)
-        Dim slot = Sim().new_Project
-        Forms.NewDevelopmentForm.DepthNumericUpDown.Value = depth
-        Forms.NewDevelopmentForm.Button2.PerformClick()
-        Return slot
-    End Function
-
     <Fact>
     Sub ExplorationBeginsOnLandAndEndTurnRunsAndBillsIt()
         Play(Sub()

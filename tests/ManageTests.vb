@@ -1,0 +1,162 @@
+Imports WindowsApplication1
+
+Public Class ManageTests
+
+    Private Shared Function Shown() As String
+        Return Forms.ManageProjectsForm.ManageProjectsTextBox.Text
+    End Function
+
+    <Fact>
+    Sub ManageProjectsPagesThroughThePlayersProjectsBothWays()
+        Play(Sub()
+                 Dim s = NewGame()
+                 Run("ManageProjectsToolStripMenuItem_Click", s, EventArgs.Empty)
+                 Assert.Equal("No active projects.", Messages.Last())
+                 Dim first = Explore(OilField(300))
+                 Dim lab = Explore(PlainLand())
+                 Run("ManageProjectsToolStripMenuItem_Click", s, EventArgs.Empty)
+                 Dim form = Forms.ManageProjectsForm
+                 Assert.Equal("Project 1 of 2", form.Label1.Text)
+                 Assert.StartsWith("Project Name: " & s.firm_Project_Name(first), Shown())
+                 form.NextProjectButton.PerformClick()
+                 Assert.StartsWith("Project Name: " & s.firm_Project_Name(lab), Shown())
+                 form.NextProjectButton.PerformClick()
+                 Assert.Equal("Project 1 of 2", form.Label1.Text)
+                 form.PreviousProjectButton.PerformClick()
+                 Assert.Equal("Project 2 of 2", form.Label1.Text)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Sub AClickOnAProjectOpensItAndItsButtonsToggleAndLiquidateAtBookValue()
+        Play(Sub()
+                 Dim s = NewGame()
+                 Dim p = PlainLand()
+                 Dim slot = Explore(p)
+                 s.firm_Project_Asset_Lease(slot) = False
+                 s.firm_Project_Asset_Bookvalue(slot) = 120000
+                 EndTurn()
+                 Aim(p)
+                 Run("pb_Click", s, EventArgs.Empty)
+                 Forms.ManageProjectsForm.StatusToggleButton.PerformClick()
+                 Assert.False(s.firm_Project_Active(slot))
+                 Aim(p)
+                 Run("pb_Click", s, EventArgs.Empty)
+                 Dim cash = s.firm_Cash(s.firm_User)
+                 Dim book = s.firm_Project_Asset_Bookvalue(slot)
+                 Answer = DialogResult.Yes
+                 Forms.ManageProjectsForm.AbandonButton.PerformClick()
+                 Assert.Equal(cash + book, s.firm_Cash(s.firm_User))
+                 Assert.Equal(book, CDbl(s.cashFlows_IA_AssetSales(s.firm_User)))
+                 Assert.Equal(0, s.firm_Project_Owner(slot))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Sub ALeaseIsKeptForTwoYears()
+        Play(Sub()
+                 Dim s = NewGame()
+                 Dim slot = Explore(PlainLand())
+                 EndTurn()
+                 Run("ManageProjectsToolStripMenuItem_Click", s, EventArgs.Empty)
+                 Forms.ManageProjectsForm.AbandonButton.PerformClick()
+                 Assert.Equal("Leases can only be cancelled after the first two years of the contract.", Messages.Last())
+                 Assert.Equal(s.firm_User, s.firm_Project_Owner(slot))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Sub ADevelopmentGetsANewTargetDepthEvenWhenItsWellIsAlreadyDeeper()
+        Play(Sub()
+                 Dim s = NewGame()
+                 Dim p = OilField(9000)
+                 Explore(p)
+                 Dim dev = Develop(p, 1500)
+                 s.land_WellDepth(p.X, p.Y) = 2500
+                 Run("ManageProjectsToolStripMenuItem_Click", s, EventArgs.Empty)
+                 Dim form = Forms.ManageProjectsForm
+                 form.NextProjectButton.PerformClick()
+                 Assert.Equal(2500D, form.DevDepthNumericUpDown.Value)
+                 form.DevDepthNumericUpDown.Value = 4000
+                 form.DevDepthSetButton.PerformClick()
+                 Assert.Equal(4000, s.firm_Project_TargetDepth(dev))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Sub AProductionGetsANewProductionLevel()
+        Play(Sub()
+                 Dim s = NewGame()
+                 Dim p = OilField(300)
+                 Explore(p)
+                 Develop(p, 1000)
+                 EndTurn()
+                 Aim(p)
+                 Run("ProductionToolStripMenuItem1_Click", s, EventArgs.Empty)
+                 Dim slot = s.new_Project
+                 Forms.NewProductionForm.Button2.PerformClick()
+                 s.clickProject = slot
+                 s.clickSelect = True
+                 Forms.ManageProjectsForm.Show()
+                 Forms.ManageProjectsForm.ProNumericUpDown.Value = 75
+                 Forms.ManageProjectsForm.ProSetProductionButton.PerformClick()
+                 Assert.Equal(0.75, s.firm_Project_TargetProd(slot))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Sub RaiseCapitalIssuesBondsThatPayCouponsAndMature()
+        Play(Sub()
+                 Dim s = NewGame()
+                 Run("DevelopmentToolStripMenuItem_Click", s, EventArgs.Empty)
+                 Assert.StartsWith("Wait until your company generates financials", Messages.Last())
+                 EndTurn()
+                 Run("DevelopmentToolStripMenuItem_Click", s, EventArgs.Empty)
+                 Dim form = Forms.RaiseCapitalForm
+                 Assert.True(form.BondRadioButton.Checked)
+                 form.BondNumericUpDownQty.Value = 30
+                 form.BondNumericUpdownDuration.Value = 1
+                 Dim cash = s.firm_Cash(s.firm_User)
+                 form.RaiseCapitalButton.PerformClick()
+                 Assert.Equal(cash + 300000, s.firm_Cash(s.firm_User))
+                 Assert.Equal({1.0, 300000.0, 2.0}, {CDbl(s.firm_Debt_Type(s.firm_User, 1)), s.firm_Debt_Facevalue(s.firm_User, 1), CDbl(s.firm_Debt_TermRemaining(s.firm_User, 1))})
+                 Dim coupon = 300000 * s.firm_COD(s.firm_User) / 2
+                 Assert.Equal(coupon, 300000 * s.firm_Debt_Rate(s.firm_User, 1), 6)
+                 Dim paid = Function()
+                                Dim before = s.firm_Cash(s.firm_User)
+                                EndTurn()
+                                Return before - s.firm_Cash(s.firm_User)
+                            End Function
+                 Assert.Equal(0.0, paid())
+                 Assert.Contains("300,000", s.BS_amt(s.firm_User))
+                 Assert.Equal(coupon, paid(), 4)
+                 Assert.Equal(1, s.firm_Debt_TermRemaining(s.firm_User, 1))
+                 Assert.Equal(0.0, paid())
+                 Assert.Equal(300000 + coupon, paid(), 4)
+                 Assert.Equal(0, s.firm_Debt_Type(s.firm_User, 1))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Sub AStockIssueIsRefusedASecondTimeInOneQuarter()
+        Play(Sub()
+                 Dim s = NewGame()
+                 EndTurn()
+                 s.firm_Share_Price(s.firm_User) = 20
+                 s.firm_MarketCap(s.firm_User) = 50000000
+                 Run("DevelopmentToolStripMenuItem_Click", s, EventArgs.Empty)
+                 Dim form = Forms.RaiseCapitalForm
+                 form.StockRadioButton.Checked = True
+                 form.StockNumericUpDown.Value = 10000
+                 form.RaiseCapitalButton.PerformClick()
+                 Assert.True(s.firm_IssuedEquityThisTurn(s.firm_User))
+                 Assert.True(s.firm_Public(s.firm_User))
+                 Run("DevelopmentToolStripMenuItem_Click", s, EventArgs.Empty)
+                 Assert.False(Forms.RaiseCapitalForm.StockRadioButton.Enabled)
+                 Forms.RaiseCapitalForm.StockRadioButton.Checked = True
+                 Forms.RaiseCapitalForm.RaiseCapitalButton.PerformClick()
+                 Assert.Equal("The board of directors will only permit one equity issue per quarter.", Messages.Last())
+             End Sub)
+    End Sub
+
+End Class
