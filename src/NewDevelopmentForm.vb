@@ -53,6 +53,9 @@ Public Class NewDevelopmentForm
     End Sub
 
     Private Sub NewDevelopmentForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' The Export button sits over the cost sheet; Mono stacks them the other way round.
+        CostTextBox.BringToFront()
+        ExportButton.BringToFront()
         'Start with an automated name:
         Me.ProjectNameTextBox.Text = Simulation.firm_Ticker(Simulation.firm_User) & " Dev_" & Convert.ToString(Simulation.new_Project)
         'Set skill/equipment levels to 3 and limit maximum depth of tower:

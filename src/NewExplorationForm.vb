@@ -58,6 +58,9 @@ Public Class NewExplorationForm
     End Sub
 
     Private Sub NewExplorationForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' The Export button sits over the cost sheet; Mono stacks them the other way round.
+        CostTextBox.BringToFront()
+        ExportButton.BringToFront()
         centerx = Simulation.firm_Project_Xlocation(Simulation.new_Project)
         centery = Simulation.firm_Project_Ylocation(Simulation.new_Project)
         ProjectNameTextBox.Text = Simulation.firm_Ticker(Simulation.firm_User) & " Exp_" & Simulation.new_Project

@@ -55,6 +55,9 @@ Public Class NewProductionForm
         Me.Dispose()  'If we cancel, then we should free the resources consumed.
     End Sub
     Private Sub NewProductionForm_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+        ' The Export button sits over the cost sheet; Mono stacks them the other way round.
+        CostTextBox.BringToFront()
+        ExportButton.BringToFront()
         ProjectNameTextBox.Text = Simulation.firm_Ticker(Simulation.firm_User) + " Pro_" + Convert.ToString(Simulation.new_Project)
         productionRate = Simulation.land_Deposit_rate(Simulation.firm_Project_Xlocation(Simulation.new_Project), Simulation.firm_Project_Ylocation(Simulation.new_Project))
         productionReserves = Simulation.land_Deposit_reserves(Simulation.firm_Project_Xlocation(Simulation.new_Project), Simulation.firm_Project_Ylocation(Simulation.new_Project))

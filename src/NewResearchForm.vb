@@ -46,6 +46,9 @@ Public Class NewResearchForm
 
 
     Private Sub NewResearchForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' The Export button sits over the cost sheet; Mono stacks them the other way round.
+        CostTextBox.BringToFront()
+        ExportButton.BringToFront()
         ProjectNameTextBox.Text = Simulation.firm_Ticker(Simulation.firm_User) & " Res_" & Convert.ToString(Simulation.new_Project)
         label2.Text = "Aftertax cost of debt: " & FormatPercent(Simulation.firm_COD(Simulation.firm_User) * (1 - Simulation.incTaxRt))
         ' Must come before the reuse scan, which only offers inactive projects, so the new slot
