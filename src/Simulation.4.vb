@@ -269,6 +269,8 @@ Partial Public Class Simulation
     ''' map size, not the screen size.
     ''' </summary>
     Private Sub pb_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pb.MouseMove
+        ' Under Mono a closed message box or window leaves the map active but unfocused, so keys are lost.
+        If ActiveForm Is Me AndAlso Not ContainsFocus Then Focus()
         mouse_ActualX = e.X
         mouse_ActualY = e.Y
         mouseX = Math.Floor(e.X / 20) + 1
