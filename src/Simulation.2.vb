@@ -239,12 +239,18 @@ Partial Public Class Simulation
             ' Menu clicks, key presses and timer ticks are handled only here, so every handler
             ' runs from inside this loop; without this call the window would stop responding.
             Application.DoEvents()
+            ' Closing the window disposes the drawing surface inside DoEvents.
+            If ExitSimulation Then Exit Do
             ' firm_User must be a valid index into firm_Name, firm_Ticker and firm_Cash. With
             ' "#,#", 1234567 shows as "$1,234,567", -1500 as "$-1,500", and 0 as "$" alone.
             TitleBar = "Wildcatter - " & firm_Name(firm_User) & " " & firm_Ticker(firm_User) & " Q" & Convert.ToString(simulation_Quarter) & " Year " & Convert.ToString(simulation_Year) & " Cash: " & String.Format("${0:#,#}", firm_Cash(firm_User))
             Me.Text = TitleBar
             Draw_Map()
         Loop
+        ' Under Mono an Application.Exit made inside DoEvents ends only that loop and disposes the
+        ' main menu, so the quit never reaches the main loop; the program ends here instead, once
+        ' exit_Simulation has disposed the map and its loop is left.
+        If IsDisposed Then Application.Exit()
     End Sub
 
 End Class

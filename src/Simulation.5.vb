@@ -96,13 +96,10 @@ Partial Public Class Simulation
 
     Private Sub exit_Simulation()
 
-        MainMenu.Dispose()
         NewSimulation.Dispose()
         ExitSimulation = True
         surface.Dispose()
         Me.Dispose()
-
-        Application.Exit()
 
 
     End Sub
