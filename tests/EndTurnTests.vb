@@ -34,6 +34,10 @@ Public Class EndTurnTests
                  Run("AnimateTimer_Tick", s, EventArgs.Empty)
                  Assert.Equal(3, s.simulation_Quarter)
                  Assert.Equal(4, s.firm_User)
+                 s.new_Turn = True
+                 Run("AnimateTimer_Tick", s, EventArgs.Empty)
+                 Assert.Equal(3, s.simulation_Quarter)
+                 s.new_Turn = False
                  Press("a"c)
                  Run("AnimateTimer_Tick", s, EventArgs.Empty)
                  Assert.Equal(3, s.simulation_Quarter)
