@@ -93,8 +93,8 @@ Module Game
     ''' <summary>A land sector with no city and no deposit.</summary>
     Function PlainLand() As Drawing.Point
         For x = 2 To Sim().lx - 1
-            For y = Sim().northTropicCircle To Sim().southTropicCircle
-                If Sim().land_Type(x, y) = 2 And Sim().land_Deposit_type(x, y) = 0 Then Return New Drawing.Point(x, y)
+            For y = Sim().northPolarCircle + 1 To Sim().southPolarCircle - 1
+                If (Sim().land_Type(x, y) = 1 Or Sim().land_Type(x, y) = 2) And Sim().land_Deposit_type(x, y) = 0 Then Return New Drawing.Point(x, y)
             Next
         Next
         Throw New Exception("no plain land")
