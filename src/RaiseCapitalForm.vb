@@ -138,7 +138,7 @@ Public Class RaiseCapitalForm
         Bondlabel6.Visible = True
         BondNumericUpDownQty.Visible = True
         BondNumericUpdownDuration.Visible = True
-        Bondlabel5.Text = "Inflow from bond issue:" & String.Format("${0:#,#}", Debt)
+        Bondlabel5.Text = "Inflow from bond issue:" & String.Format("${0:#,#}", BondNumericUpDownQty.Value * 10000)
         RaiseCapitalButton.Text = "Issue Bonds"
         StockLabel1.Visible = False
         Stocklabel2.Visible = False
@@ -222,10 +222,10 @@ Public Class RaiseCapitalForm
 
     Private Sub BondNumericUpDown_ValueChanged(sender As Object, e As EventArgs) Handles BondNumericUpDownQty.ValueChanged
         ' Each bond adds $10,000 on top of the existing bond total. Example: 25 bonds on 300,000
-        ' give 550,000.
+        ' give 550,000 for the chart; the inflow is the new issue alone, 250,000.
         Debt = DebtReset + (BondNumericUpDownQty.Value * 10000)
         Equity = Simulation.firm_RetainedEarnings(Simulation.firm_User) + Simulation.firm_CommonStock(Simulation.firm_User) + Simulation.firm_AdditionalPIC(Simulation.firm_User) - Debt
-        Bondlabel5.Text = "Inflow from bond issue:" & String.Format("${0:#,#}", Debt)
+        Bondlabel5.Text = "Inflow from bond issue:" & String.Format("${0:#,#}", BondNumericUpDownQty.Value * 10000)
         updateChart()
     End Sub
 
@@ -300,7 +300,7 @@ Public Class RaiseCapitalForm
             Simulation.firm_Debt_TermRemaining(Simulation.firm_User, idxDebt) = BondNumericUpdownDuration.Value * 2
             ' Type 1 is the value Load scans for when it sets DebtReset.
             Simulation.firm_Debt_Type(Simulation.firm_User, idxDebt) = 1
-            Simulation.firm_Cash(Simulation.firm_User) = Simulation.firm_Cash(Simulation.firm_User) + Debt
+            Simulation.firm_Cash(Simulation.firm_User) = Simulation.firm_Cash(Simulation.firm_User) + BondNumericUpDownQty.Value * 10000
             Me.Dispose()
         Else
             'Issuing Equity (Assumes all new equity is issued at current market price 

@@ -281,6 +281,8 @@ Partial Public Class Simulation
         If mouseY > ly Then mouseY = ly
     End Sub
     Private Sub pb_Click(sender As Object, e As EventArgs) Handles pb.Click
+        ' Mono raises Click for the right button too; that button opens only the map menu.
+        If TypeOf e Is MouseEventArgs AndAlso CType(e, MouseEventArgs).Button = MouseButtons.Right Then Exit Sub
         Dim n As Integer = 0
         Dim p(10) As Integer
         clickSelect = False

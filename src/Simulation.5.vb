@@ -124,6 +124,7 @@ Partial Public Class Simulation
             autorun = False
             MsgBox("You have reached the end of the simulation.  Thank you for playing Wildcatter.")
             exit_Simulation()
+            Exit Sub
         End If
 
         msgstring = ""
@@ -154,6 +155,8 @@ Partial Public Class Simulation
         generate_AIFinStatements() 'call this here so that it can use the income statement and update accordingly before updating composite company income sheet
 
         bankruptcyCheck()
+        ' The player's own Chapter 7 has ended the game.
+        If IsDisposed Then Exit Sub
 
         If audit Then auditor()
 

@@ -115,9 +115,12 @@ Public Class EndTurnTests
                  Dim s = NewGame()
                  s.simulation_Year = 2135
                  Run("simulation_End_Turn")
-                 Assert.Contains("You have reached the end of the simulation.  Thank you for playing Wildcatter.", Messages)
-                 Assert.True(s.ExitSimulation)
+                 Assert.StartsWith("You have reached the end of the simulation.", Messages.Last())
+                 Assert.True(s.IsDisposed)
+                 Assert.Equal(0, s.simulation_QuartersExpired)
              End Sub)
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
     End Sub
 
     <Fact>

@@ -64,7 +64,7 @@ Module Game
     Function NewGame(Optional ByVal scheme As String = "Green") As Simulation
         Dim leave As New System.Windows.Forms.Timer With {.Interval = 50}
         AddHandler leave.Tick, Sub()
-                                   If Sim().Text.StartsWith("Wildcatter -") Then
+                                   If Sim().Text.Contains(" - Acme Oil ") Then
                                        leave.Stop()
                                        Sim().ExitSimulation = True
                                    End If

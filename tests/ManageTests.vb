@@ -37,7 +37,10 @@ Public Class ManageTests
                  s.firm_Project_Asset_Bookvalue(slot) = 120000
                  EndTurn()
                  Aim(p)
-                 Run("pb_Click", s, EventArgs.Empty)
+                 Run("pb_Click", s, New MouseEventArgs(MouseButtons.Right, 1, 10, 10, 0))
+                 Assert.False(Forms.ManageProjectsForm.Visible)
+                 Run("pb_Click", s, New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0))
+                 Assert.True(Forms.ManageProjectsForm.Visible)
                  Forms.ManageProjectsForm.StatusToggleButton.PerformClick()
                  Assert.False(s.firm_Project_Active(slot))
                  Aim(p)
@@ -134,6 +137,27 @@ Public Class ManageTests
                  Assert.Equal(0.0, paid())
                  Assert.Equal(300000 + coupon, paid(), 4)
                  Assert.Equal(0, s.firm_Debt_Type(s.firm_User, 1))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Sub ASecondBondIssueRaisesCashByItsOwnFaceValueAndTheBooksStillBalance()
+        Play(Sub()
+                 Dim s = NewGame()
+                 EndTurn()
+                 For Each issue In {1, 2}
+                     Run("DevelopmentToolStripMenuItem_Click", s, EventArgs.Empty)
+                     Dim form = Forms.RaiseCapitalForm
+                     Assert.Equal("Inflow from bond issue:$", form.Bondlabel5.Text)
+                     form.BondNumericUpDownQty.Value = 100
+                     Assert.Equal("Inflow from bond issue:$1,000,000", form.Bondlabel5.Text)
+                     Dim cash = s.firm_Cash(s.firm_User)
+                     form.RaiseCapitalButton.PerformClick()
+                     Assert.Equal(cash + 1000000, s.firm_Cash(s.firm_User))
+                     EndTurn()
+                 Next
+                 Dim amt = s.BS_amt(s.firm_User).Split(vbNewLine).Select(Function(a) Val(a.Replace(",", ""))).ToArray()
+                 Assert.Equal(amt(4) + amt(10), amt(14) + amt(17) + amt(22))
              End Sub)
     End Sub
 

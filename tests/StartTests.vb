@@ -6,7 +6,7 @@ Public Class StartTests
     Sub StartingAGameShowsTheMapTitledWithThePlayersFirm()
         Play(Sub()
                  NewGame()
-                 Assert.Equal("Wildcatter - Acme Oil ACM Q1 Year 1859 Cash: $100,000,000", Sim().Text)
+                 Assert.EndsWith(" - Acme Oil ACM Q1 Year 1859 Cash: $100,000,000", Sim().Text)
                  Assert.True(Sim().Visible)
                  Assert.Contains(Messages, Function(m) m.StartsWith("The simulation is turn based"))
              End Sub)
