@@ -104,7 +104,7 @@ Public Class EndTurnTests
     End Sub
 
     <Fact>
-    Sub ClosingTheMapEndsTheGameAndSoDoesTheYear2135()
+    Sub ClosingTheMapTheYear2135AndThePlayersChapter7EachEndTheGame()
         Play(Sub()
                  Dim s = NewGame()
                  s.Close()
@@ -118,6 +118,14 @@ Public Class EndTurnTests
                  Assert.StartsWith("You have reached the end of the simulation.", Messages.Last())
                  Assert.True(s.IsDisposed)
                  Assert.Equal(0, s.simulation_QuartersExpired)
+             End Sub)
+        Play(Sub()
+                 Dim s = NewGame()
+                 s.firm_Cash(s.firm_User) = -1000000000.0
+                 Run("simulation_End_Turn")
+                 Assert.StartsWith("You were unable to satisfy your creditors", Messages.Last())
+                 Assert.True(s.IsDisposed)
+                 Assert.Equal(1, s.simulation_Quarter)
              End Sub)
         GC.Collect()
         GC.WaitForPendingFinalizers()
