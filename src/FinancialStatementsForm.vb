@@ -378,7 +378,7 @@ Public Class FinancialStatementsForm
                         Simulation.incomeStatement_InterestExp(Simulation.firm_User) = Simulation.incomeStatement_InterestExp(Simulation.firm_User) + (Simulation.firm_Debt_Facevalue(Simulation.firm_User, i2) * Simulation.firm_Debt_Rate(Simulation.firm_User, i2))
                         ' The repayment is stored as a negative financing flow so that the cash
                         ' flow totals, which only add, treat it as an outflow.
-                        Simulation.cashFlows_FA_DebtRpd(Simulation.firm_User) = (-1) * (Simulation.firm_Debt_Facevalue(Simulation.firm_User, i2))
+                        Simulation.cashFlows_FA_DebtRpd(Simulation.firm_User) = Simulation.cashFlows_FA_DebtRpd(Simulation.firm_User) + (-1) * (Simulation.firm_Debt_Facevalue(Simulation.firm_User, i2))
                         Simulation.firm_Debt_Type(Simulation.firm_User, i2) = 0
                     ElseIf Simulation.firm_Debt_TermRemaining(Simulation.firm_User, i2) > 1 And Simulation.firm_Debt_EvenQuarterIssued(Simulation.firm_User, i2) = False And Simulation.simulation_Quarter Mod 2 = 0 Then
                         Simulation.firm_Debt_TermRemaining(Simulation.firm_User, i2) = Simulation.firm_Debt_TermRemaining(Simulation.firm_User, i2) - 1
@@ -388,7 +388,7 @@ Public Class FinancialStatementsForm
                         Simulation.firm_Cash(Simulation.firm_User) = Simulation.firm_Cash(Simulation.firm_User) - Simulation.firm_Debt_Facevalue(Simulation.firm_User, i2)
                         Simulation.firm_Cash(Simulation.firm_User) = Simulation.firm_Cash(Simulation.firm_User) - (Simulation.firm_Debt_Facevalue(Simulation.firm_User, i2) * Simulation.firm_Debt_Rate(Simulation.firm_User, i2))
                         Simulation.incomeStatement_InterestExp(Simulation.firm_User) = Simulation.incomeStatement_InterestExp(Simulation.firm_User) + (Simulation.firm_Debt_Facevalue(Simulation.firm_User, i2) * Simulation.firm_Debt_Rate(Simulation.firm_User, i2))
-                        Simulation.cashFlows_FA_DebtRpd(Simulation.firm_User) = (-1) * (Simulation.firm_Debt_Facevalue(Simulation.firm_User, i2))
+                        Simulation.cashFlows_FA_DebtRpd(Simulation.firm_User) = Simulation.cashFlows_FA_DebtRpd(Simulation.firm_User) + (-1) * (Simulation.firm_Debt_Facevalue(Simulation.firm_User, i2))
                         Simulation.firm_Debt_Type(Simulation.firm_User, i2) = 0
                     End If
             End Select
@@ -480,10 +480,13 @@ Public Class FinancialStatementsForm
         ' call below is resolved at run time.
         obj_Excel = CreateObject("Excel.Application")
         obj_Excel.visible = True
+        ' Worksheets 2 and 3 are used further down, so the new workbook is made with three sheets;
+        ' the player's own setting is put back afterwards.
+        Dim sheetsInNewWorkbook As Object = obj_Excel.SheetsInNewWorkbook
+        obj_Excel.SheetsInNewWorkbook = 3
         obj_Book = obj_Excel.Workbooks.Add
+        obj_Excel.SheetsInNewWorkbook = sheetsInNewWorkbook
         obj_Sheet = obj_Book.Worksheets(1)
-        ' Worksheets 2 and 3 are used further down, so the new workbook must start with at least
-        ' three sheets.
         obj_Book.worksheets(1).Name = "Balance Sheet"
 
         Dim str1 As String

@@ -76,8 +76,7 @@ Public Class ManageProjectsForm
     Dim ocnDepth As Integer
 
     ''' <summary>
-    ''' Assigned only in the production branches of deriveProjectFlows, and not cleared at the start
-    ''' of that function. Its value is whatever the last production calculation left.
+    ''' Cleared at the start of deriveProjectFlows and assigned only in its production branches.
     ''' </summary>
     Dim DDnABenefit As Double = 0
 
@@ -104,6 +103,8 @@ Public Class ManageProjectsForm
         ProSetProductionButton.Visible = False
 
         findUserProjects()
+        ' With no projects, findUserProjects has disposed the form.
+        If IsDisposed Then Exit Sub
         ' With clickSelect set, findUserProjects has already moved CurrentProjectView to the
         ' clicked project.
         If Simulation.clickSelect Then
@@ -211,7 +212,7 @@ Public Class ManageProjectsForm
                         pString = pString & "Mcf gas remaining: " & String.Format("{0:#,#}", (Simulation.land_Deposit_reserves(Simulation.firm_Project_Xlocation(PjctVu), Simulation.firm_Project_Ylocation(PjctVu)) * Simulation.natGasbyprodRatio)) & vbNewLine
                     ElseIf Simulation.land_Deposit_type(Simulation.firm_Project_Xlocation(PjctVu), Simulation.firm_Project_Ylocation(PjctVu)) = 2 Then
                         'Gas reserve specified in Mcf
-                        pString = pString & "Mcf gas remaining: " & String.Format("{0:#,#}", (Simulation.land_Deposit_reserves(Simulation.firm_Project_Xlocation(PjctVu), Simulation.firm_Project_Ylocation(PjctVu)) * Simulation.natGasbyprodRatio)) & vbNewLine
+                        pString = pString & "Mcf gas remaining: " & String.Format("{0:#,#}", Simulation.land_Deposit_reserves(Simulation.firm_Project_Xlocation(PjctVu), Simulation.firm_Project_Ylocation(PjctVu))) & vbNewLine
                     End If
                 Else
                     pString = pString & "Asset Life Remaining: " & String.Format("{0:#,#}", Simulation.firm_Project_Asset_Life(PjctVu)) & " years" & vbNewLine
@@ -267,16 +268,15 @@ Public Class ManageProjectsForm
                     pString = pString + "Net cash flows " + String.Format("{0:#,#}", net)
                 Else
                     ' Multiplication binds first, so only the depreciation is scaled. With
-                    ' depreciation 20,000 and incTxRt 0.3 this adds 14,000 to the quarterly cost.
-                    pString = pString + "Net cash flows " + String.Format("{0:#,#}", Simulation.firm_Project_Quarterly_Cost(PjctVu) + Simulation.firm_Project_Quarterly_Depreciation(PjctVu) * (1 - incTxRt)) + vbNewLine
+                    ' depreciation 20,000 and incTxRt 0.3 this adds 6,000 to the quarterly cost.
+                    pString = pString + "Net cash flows " + String.Format("{0:#,#}", Simulation.firm_Project_Quarterly_Cost(PjctVu) + Simulation.firm_Project_Quarterly_Depreciation(PjctVu) * incTxRt) + vbNewLine
                 End If
             ElseIf Simulation.firm_Project_Asset_Lease(PjctVu) = True Then
                 If (Simulation.firm_Project_Type(PjctVu) = 2) Or (Simulation.firm_Project_Type(PjctVu) = 5) Then
                     net = flows
                     pString = pString + "Net cash flows " + String.Format("{0:#,#}", net)
                 Else
-                    ' For leased assets the depreciation is scaled by incTxRt, not by (1 -
-                    ' incTxRt).
+                    ' For leased assets the depreciation is also scaled by incTxRt.
                     pString = pString + "Net cash flows " + String.Format("{0:#,#}", Simulation.firm_Project_Quarterly_Cost(PjctVu) + Simulation.firm_Project_Quarterly_Depreciation(PjctVu) * incTxRt) + vbNewLine
                 End If
             End If
@@ -365,11 +365,11 @@ Public Class ManageProjectsForm
             ProNumericUpDown.Visible = True
             ProPercentLabel.Visible = True
             ProSetProductionButton.Visible = True
-            ' TargetProd is a fraction, shown as a whole percent. Int floors after the multiply,
-            ' so 0.75 shows as 75, but 0.57 * 100 is 56.99999999999999 in Double and shows as 56.
+            ' TargetProd is a fraction, shown as a whole percent. Rounding after the multiply
+            ' shows 0.57, which is 56.99999999999999 * 100 in Double, as 57.
             ' The spinner only accepts 50 to 110, so setting Value throws
             ' ArgumentOutOfRangeException unless TargetProd lies between 0.50 and 1.10.
-            ProNumericUpDown.Value = CDec(Int(Simulation.firm_Project_TargetProd(PjctVu) * 100))
+            ProNumericUpDown.Value = CDec(Math.Round(Simulation.firm_Project_TargetProd(PjctVu) * 100))
         Else
             ProPercentLabel.Visible = False
             ProNumericUpDown.Visible = False
@@ -423,8 +423,8 @@ Public Class ManageProjectsForm
 
     ''' <summary>
     ''' Returns the itemised cash flow text, with costs made negative by -1 *. As a side effect it
-    ''' sets revenues and flows, which are reset to 0 first, and DDnABenefit in the production
-    ''' branches.
+    ''' sets revenues, flows and DDnABenefit, which are reset to 0 first; DDnABenefit is set again
+    ''' only in the production branches.
     ''' </summary>
     Function deriveProjectFlows(ByVal pj As Integer)
         Dim offshoreTrue As Boolean = True
@@ -432,6 +432,7 @@ Public Class ManageProjectsForm
         Dim newString As String = ""
         revenues = 0
         flows = 0
+        DDnABenefit = 0
         Select Case Simulation.firm_Project_Type(pj)
             Case 1
                 distance = Simulation.cityDistanceFrom(Simulation.firm_Project_Xlocation(pj), Simulation.firm_Project_Ylocation(pj))
@@ -445,7 +446,7 @@ Public Class ManageProjectsForm
 
                 If Not (Simulation.firm_Project_Asset_Lease(pj)) Then
                     If (Simulation.firm_Project_Asset_Life(pj) > 0) And (Simulation.firm_Project_Active(pj)) Then
-                        newString = newString & "Depreciation Tax Benefit " & String.Format("{0:#,#}", Math.Abs(Math.Round(Simulation.firm_Project_Quarterly_Depreciation(pj) * (1 - incTxRt), 2))) & vbNewLine
+                        newString = newString & "Depreciation Tax Benefit " & String.Format("{0:#,#}", Math.Abs(Math.Round(Simulation.firm_Project_Quarterly_Depreciation(pj) * incTxRt, 2))) & vbNewLine
                     End If
                 ElseIf Simulation.firm_Project_Asset_Lease(pj) = True Then
                     ' Exploration lease payments divide the equipment cost by 56, development by
@@ -469,8 +470,8 @@ Public Class ManageProjectsForm
 
                 If Not (Simulation.firm_Project_Asset_Lease(pj)) Then
                     If (Simulation.firm_Project_Asset_Life(pj) > 0) And (Simulation.firm_Project_Active(pj)) Then
-                        newString = newString & "Depreciation Tax Benefit " & String.Format("{0:#,#}", Math.Abs(Math.Round(Simulation.firm_Project_Quarterly_Depreciation(pj) * (1 - incTxRt), 2))) & vbNewLine
-                        flows = flows + Math.Abs(Math.Round(Simulation.firm_Project_Quarterly_Depreciation(pj) * (1 - incTxRt), 2))
+                        newString = newString & "Depreciation Tax Benefit " & String.Format("{0:#,#}", Math.Abs(Math.Round(Simulation.firm_Project_Quarterly_Depreciation(pj) * incTxRt, 2))) & vbNewLine
+                        flows = flows + Math.Abs(Math.Round(Simulation.firm_Project_Quarterly_Depreciation(pj) * incTxRt, 2))
                     End If
                 ElseIf Simulation.firm_Project_Asset_Lease(pj) = True Then
                     newString = newString & "Equipment Lease Payment " & String.Format("{0:#,#}", -1 * Math.Round(((devEQBcostOnsh + Simulation.firm_Project_Equipment_Quality(pj) * devEQIcostOnsh) / 32), 2)) & vbNewLine
@@ -506,13 +507,13 @@ Public Class ManageProjectsForm
                     newString = newString & "Lifting and transportation costs" & String.Format("{0:#,#}", -1 * (Simulation.firm_Project_OilProduced(pj) * liftcostOnShore * Simulation.firm_Project_TargetProd(pj))) & vbNewLine
 
                     'Dependent on production in barrels
-                    newString = newString & "DD & A tax benefit " & String.Format("{0:#,#}", (Simulation.firm_Project_OilProduced(pj) * Simulation.firm_Project_TargetProd(pj) * Simulation.firm_Project_Quarterly_Depreciation(pj) * (1 - incTxRt))) & vbNewLine
+                    newString = newString & "DD & A tax benefit " & String.Format("{0:#,#}", (Simulation.firm_Project_OilProduced(pj) * Simulation.firm_Project_TargetProd(pj) * Simulation.firm_Project_Quarterly_Depreciation(pj) * incTxRt)) & vbNewLine
                     newString = newString & "DD & A per 1000 barrels/mcf" & String.Format("{0:#,#}", Simulation.firm_Project_Quarterly_Depreciation(pj) * 1000) & vbNewLine
 
                     ' The quarterly depreciation is applied per unit produced here, which is why
                     ' the line above shows it times 1000. Example: 10,000 barrels * 0.8 * 2 * (1 -
                     ' 0.3) = 11,200.
-                    DDnABenefit = Simulation.firm_Project_OilProduced(pj) * Simulation.firm_Project_TargetProd(pj) * Simulation.firm_Project_Quarterly_Depreciation(pj) * (1 - incTxRt)
+                    DDnABenefit = Simulation.firm_Project_OilProduced(pj) * Simulation.firm_Project_TargetProd(pj) * Simulation.firm_Project_Quarterly_Depreciation(pj) * incTxRt
 
                     ' Production flows leave out revenue and the DD&A benefit. updateProjectScreen
                     ' adds those back when it computes net.
@@ -533,10 +534,10 @@ Public Class ManageProjectsForm
                     newString = newString & "Lifting and transportation costs" & String.Format("{0:#,#}", -1 * (Simulation.firm_Project_GasProduced(pj) * liftcostOnshoreGas * Simulation.firm_Project_TargetProd(pj))) & vbNewLine
 
                     'Dependent on production in mcf
-                    newString = newString & "DD & A tax benefit " & String.Format("{0:#,#}", (Simulation.firm_Project_GasProduced(pj) * Simulation.firm_Project_TargetProd(pj) * Simulation.firm_Project_Quarterly_Depreciation(pj) * (1 - incTxRt))) & vbNewLine
+                    newString = newString & "DD & A tax benefit " & String.Format("{0:#,#}", (Simulation.firm_Project_GasProduced(pj) * Simulation.firm_Project_TargetProd(pj) * Simulation.firm_Project_Quarterly_Depreciation(pj) * incTxRt)) & vbNewLine
                     newString = newString & "DD & A per 1000 barrels/mcf" & String.Format("{0:#,#}", Simulation.firm_Project_Quarterly_Depreciation(pj) * 1000) & vbNewLine
 
-                    DDnABenefit = Simulation.firm_Project_GasProduced(pj) * Simulation.firm_Project_TargetProd(pj) * Simulation.firm_Project_Quarterly_Depreciation(pj) * (1 - incTxRt)
+                    DDnABenefit = Simulation.firm_Project_GasProduced(pj) * Simulation.firm_Project_TargetProd(pj) * Simulation.firm_Project_Quarterly_Depreciation(pj) * incTxRt
 
                     flows = -1 * (lndUseFeeBcost - distance * lnduseFeeIcost) + -1 * (Simulation.firm_Project_HR_Skillevel(pj) * proHRIcostOnsh + proHRBcostOnsh) + -1 * (Simulation.firm_Project_GasProduced(pj) * liftcostOnshoreGas * Simulation.firm_Project_TargetProd(pj))
                 End If
@@ -551,7 +552,7 @@ Public Class ManageProjectsForm
 
                 If Not (Simulation.firm_Project_Asset_Lease(pj)) Then
                     If (Simulation.firm_Project_Asset_Life(pj) > 0) And (Simulation.firm_Project_Active(pj)) Then
-                        newString = newString & "Depreciation Tax Benefit " & String.Format("{0:#,#}", Math.Abs(Math.Round(Simulation.firm_Project_Quarterly_Depreciation(pj) * (1 - incTxRt), 2))) & vbNewLine
+                        newString = newString & "Depreciation Tax Benefit " & String.Format("{0:#,#}", Math.Abs(Math.Round(Simulation.firm_Project_Quarterly_Depreciation(pj) * incTxRt, 2))) & vbNewLine
                     End If
                 ElseIf Simulation.firm_Project_Asset_Lease(pj) = True Then
                     newString = newString & "Equipment Lease Payment " & String.Format("{0:#,#}", -1 * Math.Round(((offshExpEqptBcost + Simulation.firm_Project_Equipment_Quality(pj) * offshExpEqptIcost) / 56), 2)) & vbNewLine
@@ -569,8 +570,8 @@ Public Class ManageProjectsForm
 
                 If Not (Simulation.firm_Project_Asset_Lease(pj)) Then
                     If (Simulation.firm_Project_Asset_Life(pj) > 0) And (Simulation.firm_Project_Active(pj)) Then
-                        newString = newString & "Depreciation Tax Benefit " & String.Format("{0:#,#}", Math.Abs(Math.Round(Simulation.firm_Project_Quarterly_Depreciation(pj) * (1 - incTxRt), 2))) & vbNewLine
-                        flows = flows + Math.Abs(Math.Round(Simulation.firm_Project_Quarterly_Depreciation(pj) * (1 - incTxRt), 2))
+                        newString = newString & "Depreciation Tax Benefit " & String.Format("{0:#,#}", Math.Abs(Math.Round(Simulation.firm_Project_Quarterly_Depreciation(pj) * incTxRt, 2))) & vbNewLine
+                        flows = flows + Math.Abs(Math.Round(Simulation.firm_Project_Quarterly_Depreciation(pj) * incTxRt, 2))
                     End If
                 ElseIf Simulation.firm_Project_Asset_Lease(pj) = True Then
                     newString = newString & "Equipment Lease Payment " & String.Format("{0:#,#}", -1 * Math.Round(((devEQBcostOffsh + Simulation.firm_Project_Equipment_Quality(pj) * devEQIcostOffsh) / 32), 2)) & vbNewLine
@@ -595,10 +596,10 @@ Public Class ManageProjectsForm
                     newString = newString & "Consignment fees " & String.Format("{0:#,#}", -1 * (lndUseFeeBcost - distance * lnduseFeeIcost)) & vbNewLine
                     newString = newString & "Wages " & String.Format("{0:#,#}", -1 * (Simulation.firm_Project_HR_Skillevel(pj) * proHRIcostOffsh + proHRBcostOffsh)) & vbNewLine
                     newString = newString & "Lifting and transportation costs" & String.Format("{0:#,#}", -1 * (Simulation.firm_Project_OilProduced(pj) * liftcostOffshore * Simulation.firm_Project_TargetProd(pj))) & vbNewLine
-                    newString = newString & "DD & A tax benefit " & String.Format("{0:#,#}", (Simulation.firm_Project_OilProduced(pj) * Simulation.firm_Project_TargetProd(pj) * Simulation.firm_Project_Quarterly_Depreciation(pj) * (1 - incTxRt))) & vbNewLine
+                    newString = newString & "DD & A tax benefit " & String.Format("{0:#,#}", (Simulation.firm_Project_OilProduced(pj) * Simulation.firm_Project_TargetProd(pj) * Simulation.firm_Project_Quarterly_Depreciation(pj) * incTxRt)) & vbNewLine
                     newString = newString & "DD & A per 1000 barrels/mcf" & String.Format("{0:#,#}", Simulation.firm_Project_Quarterly_Depreciation(pj) * 1000) & vbNewLine
 
-                    DDnABenefit = Simulation.firm_Project_OilProduced(pj) * Simulation.firm_Project_TargetProd(pj) * Simulation.firm_Project_Quarterly_Depreciation(pj) * (1 - incTxRt)
+                    DDnABenefit = Simulation.firm_Project_OilProduced(pj) * Simulation.firm_Project_TargetProd(pj) * Simulation.firm_Project_Quarterly_Depreciation(pj) * incTxRt
 
                     flows = -1 * (lndUseFeeBcost - distance * lnduseFeeIcost) + -1 * (Simulation.firm_Project_HR_Skillevel(pj) * proHRIcostOffsh + proHRBcostOffsh) + -1 * (Simulation.firm_Project_OilProduced(pj) * liftcostOffshore * Simulation.firm_Project_TargetProd(pj))
                 ElseIf Simulation.land_Deposit_type(Simulation.firm_Project_Xlocation(pj), Simulation.firm_Project_Ylocation(pj)) = 2 Then
@@ -608,10 +609,10 @@ Public Class ManageProjectsForm
                     newString = newString & "Consignment fees " & String.Format("{0:#,#}", -1 * (lndUseFeeBcost - distance * lnduseFeeIcost)) & vbNewLine
                     newString = newString & "Wages " & String.Format("{0:#,#}", -1 * (Simulation.firm_Project_HR_Skillevel(pj) * proHRIcostOffsh + proHRBcostOffsh)) & vbNewLine
                     newString = newString & "Lifting and transportation costs" & String.Format("{0:#,#}", -1 * (Simulation.firm_Project_GasProduced(pj) * liftcostOffshoreGas * Simulation.firm_Project_TargetProd(pj))) & vbNewLine
-                    newString = newString & "DD & A tax benefit " & String.Format("{0:#,#}", (Simulation.firm_Project_GasProduced(pj) * Simulation.firm_Project_TargetProd(pj) * Simulation.firm_Project_Quarterly_Depreciation(pj) * (1 - incTxRt))) & vbNewLine
+                    newString = newString & "DD & A tax benefit " & String.Format("{0:#,#}", (Simulation.firm_Project_GasProduced(pj) * Simulation.firm_Project_TargetProd(pj) * Simulation.firm_Project_Quarterly_Depreciation(pj) * incTxRt)) & vbNewLine
                     newString = newString & "DD & A per 1000 barrels/mcf" & String.Format("{0:#,#}", Simulation.firm_Project_Quarterly_Depreciation(pj) * 1000) & vbNewLine
 
-                    DDnABenefit = Simulation.firm_Project_GasProduced(pj) * Simulation.firm_Project_TargetProd(pj) * Simulation.firm_Project_Quarterly_Depreciation(pj) * (1 - incTxRt)
+                    DDnABenefit = Simulation.firm_Project_GasProduced(pj) * Simulation.firm_Project_TargetProd(pj) * Simulation.firm_Project_Quarterly_Depreciation(pj) * incTxRt
 
                     flows = -1 * (lndUseFeeBcost - distance * lnduseFeeIcost) + -1 * (Simulation.firm_Project_HR_Skillevel(pj) * proHRIcostOffsh + proHRBcostOffsh) + -1 * (Simulation.firm_Project_GasProduced(pj) * liftcostOffshoreGas * Simulation.firm_Project_TargetProd(pj))
                 End If
@@ -629,7 +630,7 @@ Public Class ManageProjectsForm
 
                 If Not (Simulation.firm_Project_Asset_Lease(pj)) Then
                     If (Simulation.firm_Project_Asset_Life(pj) > 0) And (Simulation.firm_Project_Active(pj)) Then
-                        newString = newString & "Depreciation Tax Benefit " & String.Format("{0:#,#}", Math.Abs(Math.Round(Simulation.firm_Project_Quarterly_Depreciation(pj) * (1 - incTxRt), 2))) & vbNewLine
+                        newString = newString & "Depreciation Tax Benefit " & String.Format("{0:#,#}", Math.Abs(Math.Round(Simulation.firm_Project_Quarterly_Depreciation(pj) * incTxRt, 2))) & vbNewLine
                     End If
                 ElseIf Simulation.firm_Project_Asset_Lease(pj) = True Then
                     ' Math.Round with 0 digits rounds halves to even, so a building cost of 400
@@ -699,6 +700,8 @@ Public Class ManageProjectsForm
             If Simulation.clickSelect Then
                 Me.Dispose()
             End If
+            ' Disposed by the line above, or by findUserProjects when no project is left.
+            If IsDisposed Then Exit Sub
             updateProjectScreen(userProjects(1))
         Else
             'nothing. Do not leave form, continue with changes.

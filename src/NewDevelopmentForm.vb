@@ -261,15 +261,16 @@ Public Class NewDevelopmentForm
             Simulation.firm_Project_Asset_Lease(Simulation.new_Project) = False
             costTableCellfinal = 4
             Me.costDesc(4) = "Depreciation tax benefit"
-            ' The benefit is (1 - tax rate) times one quarter's share of the price, always taken
+            ' The benefit is the tax rate times one quarter's share of the price, always taken
             ' as positive.
-            Me.costAmt(4) = Math.Abs(Math.Round((1 - Me.incTxRt) * ((Me.eqptBaseCost + Simulation.firm_Project_Equipment_Quality(Simulation.new_Project) * Me.eqptIncCost) / (4 * 8)), 2))
+            Me.costAmt(4) = Math.Abs(Math.Round(Me.incTxRt * ((Me.eqptBaseCost + Simulation.firm_Project_Equipment_Quality(Simulation.new_Project) * Me.eqptIncCost) / (4 * 8)), 2))
             Simulation.firm_Project_Quarterly_InctvCost(Simulation.new_Project) = costAmt(1)
             Me.depreciationFlow = costAmt(4)
             Me.quarterlyOutflows = costAmt(1) + costAmt(2) + costAmt(3) + costAmt(4)
-            ' In the purchase quarter, the full price is added on top of the regular flow.
-            ' Example: a quarterly flow of -20000 and a price of 160000 give -180000.
-            Me.initialOutflows = Me.quarterlyOutflows - eqptBaseCost - Simulation.firm_Project_Equipment_Quality(Simulation.new_Project) * Me.eqptIncCost
+            ' In the purchase quarter, the full price is added on top of the regular flow, unless
+            ' the equipment is reused. Example: a quarterly flow of -20000 and a price of 160000
+            ' give -180000.
+            Me.initialOutflows = Me.quarterlyOutflows - If(Me.usingOldAssets, 0, eqptBaseCost + Simulation.firm_Project_Equipment_Quality(Simulation.new_Project) * Me.eqptIncCost)
             Me.InitialOutflowLabel.Text = String.Format("{0:#,#}", Me.initialOutflows)
             ' Slot 5 is cleared so the export loop, which stops at the first empty description,
             ' does not carry over the lease tax line.

@@ -249,15 +249,15 @@ Public Class NewExplorationForm
             Simulation.firm_Project_Asset_Lease(Simulation.new_Project) = False
             geolen = 3
             costDesc(3) = "Depreciation tax benefit"
-            ' This is a positive inflow equal to (1 - tax rate) × quarterly equipment cost. For
-            ' example, 28,571.43 × 0.7 = 20,000.00.
-            costAmt(3) = Math.Abs(Math.Round((1 - incTxRt) * ((eqptBaseCost + Simulation.firm_Project_Equipment_Quality(Simulation.new_Project) * eqptIncCost) / 56), 2))
+            ' This is a positive inflow equal to tax rate × quarterly equipment cost. For
+            ' example, 28,571.43 × 0.3 = 8,571.43.
+            costAmt(3) = Math.Abs(Math.Round(incTxRt * ((eqptBaseCost + Simulation.firm_Project_Equipment_Quality(Simulation.new_Project) * eqptIncCost) / 56), 2))
             Simulation.firm_Project_Quarterly_InctvCost(Simulation.new_Project) = costAmt(1)
             depreciationFlow = costAmt(3)
             quarterlyOutflows = costAmt(1) + costAmt(2) + costAmt(3)
-            ' The first quarter also pays the full purchase price. For example, -25,000 -
-            ' 1,600,000 = -1,625,000.
-            initialOutflows = quarterlyOutflows - eqptBaseCost - Simulation.firm_Project_Equipment_Quality(Simulation.new_Project) * eqptIncCost
+            ' The first quarter also pays the full purchase price, unless the equipment is reused.
+            ' For example, -25,000 - 1,600,000 = -1,625,000.
+            initialOutflows = quarterlyOutflows - If(usingOldAssets, 0, eqptBaseCost + Simulation.firm_Project_Equipment_Quality(Simulation.new_Project) * eqptIncCost)
             InitialOutflowLabel.Text = String.Format("{0:#,#}", initialOutflows)
             costDesc(4) = ""
             costAmt(4) = 0
@@ -289,7 +289,7 @@ Public Class NewExplorationForm
             Exit Sub
         End Try
         ' initialOutflows is negative. The tax inflow is removed because it is credited only at
-        ' end of turn. For example, 2,000,000 - 1,625,000 - 20,000 = 355,000 passes.
+        ' end of turn. For example, 2,000,000 - 1,625,000 - 8,571.43 = 366,428.57 passes.
         If Simulation.firm_Cash(Simulation.firm_User) + initialOutflows - depreciationFlow < 0 Then
             MsgBox("You do not have the cash for this project!" & vbNewLine & "Note: Depreciation inflow will not occur until end of turn when taxes are assessed.")
             Exit Sub' end program if not enough cash available

@@ -233,17 +233,17 @@ Public Class NewProductionForm
         Simulation.firm_Project_Asset_Lease(Simulation.new_Project) = False
         milestonenumber = 6
         costDesc(6) = "Depreciation tax benefit"
-        ' The asset cost is spread over 56 and scaled by (1 - incTxRt). Example: 1,300,000 / 56 =
-        ' 23,214.29, and with a 0.3 tax rate that gives 16,250.00. Abs keeps the value positive.
-        costAmt(6) = Math.Abs(Math.Round((1 - incTxRt) * ((eqptBaseCost + Simulation.firm_Project_Equipment_Quality(Simulation.new_Project) * eqptIncCost) / 56), 2))
+        ' The asset cost is spread over 56 and scaled by incTxRt. Example: 1,300,000 / 56 =
+        ' 23,214.29, and with a 0.3 tax rate that gives 6,964.29. Abs keeps the value positive.
+        costAmt(6) = Math.Abs(Math.Round(incTxRt * ((eqptBaseCost + Simulation.firm_Project_Equipment_Quality(Simulation.new_Project) * eqptIncCost) / 56), 2))
         Simulation.firm_Project_Quarterly_InctvCost(Simulation.new_Project) = costAmt(3)
         depreciationFlow = costAmt(6)
         ' This is a net figure: revenues and the depreciation item are positive, costs are
         ' negative.
         quarterlyOutflows = costAmt(1) + costAmt(2) + costAmt(3) + costAmt(4) + costAmt(5) + costAmt(6)
-        ' The first quarter also pays for the equipment. Example: a net 50,000 with a 1,300,000
-        ' asset gives -1,250,000.
-        initialOutflows = quarterlyOutflows - eqptBaseCost - (Simulation.firm_Project_Equipment_Quality(Simulation.new_Project) * eqptIncCost)
+        ' The first quarter also pays for the equipment, unless it is reused. Example: a net 50,000
+        ' with a 1,300,000 asset gives -1,250,000.
+        initialOutflows = quarterlyOutflows - If(usingOldAssets, 0, eqptBaseCost + (Simulation.firm_Project_Equipment_Quality(Simulation.new_Project) * eqptIncCost))
         InitialOutflowLabel.Text = String.Format("{0:#,#}", initialOutflows)
         CostTextBox.TextAlign = HorizontalAlignment.Right
 

@@ -95,6 +95,7 @@ Public Class NewResearchForm
             Else
                 messageString = Convert.ToString(Simulation.firm_Project_Asset_Life(Simulation.new_Project)) & " year(s) asset life remaining."
             End If
+            Label6.Text = messageString
             ' The lease or own choice is fixed by the reused assets, so the player cannot change
             ' it.
             LeaseRadioButton.Hide()
@@ -165,15 +166,15 @@ Public Class NewResearchForm
             Simulation.firm_Project_Asset_Lease(Simulation.new_Project) = False
             projExpLength = 3
             costDesc(3) = "Depreciation tax benefit"
-            ' For example, 1,600,000 / 160 = 10,000, and with a 30% rate this gives 7,000.
-            costAmt(3) = Math.Abs(Math.Round((1 - incTxRt) * (resBuildingCost / 160), 2))
+            ' For example, 1,600,000 / 160 = 10,000, and with a 30% rate this gives 3,000.
+            costAmt(3) = Math.Abs(Math.Round(incTxRt * (resBuildingCost / 160), 2))
             Simulation.firm_Project_Quarterly_InctvCost(Simulation.new_Project) = 0 'no investment tax credit investment
             depreciationFlow = costAmt(3)
 
             quarterlyOutflows = costAmt(1) + costAmt(2) + costAmt(3)
             ' The cost lines are negative, so subtracting the purchase adds it to the outflow. For
-            ' example, -4,000 - 1,600,000 = -1,604,000.
-            initialOutflows = quarterlyOutflows - resBuildingCost
+            ' example, -4,000 - 1,600,000 = -1,604,000. Reused assets are not bought again.
+            initialOutflows = quarterlyOutflows - If(usingOldAssets, 0, resBuildingCost)
             InitialOutflowLabel.Text = String.Format("{0:#,#}", initialOutflows)
             ' Clears the lease tax line so the export loop stops after three entries.
             costDesc(4) = ""

@@ -53,13 +53,12 @@ Public Class RaiseCapitalForm
         strHelp = "Notes: Raising capital with a stock offering is only available if the market is receptive.  Your firm's board will only approve one stock issue per turn, and repeated stock issues may signal investors of a cash flow problem.  Bond issues are always available, with interest rates influenced by the likelihood of your firm to default."
         RaiseCapitalTextBox.Text = strHelp
 
-        ' DebtReset ends as the face value of the highest-numbered slot of type 1, the type this
-        ' form gives bonds, or stays 0 if there is none. Slots 1 to 500 must exist in
-        ' firm_Debt_Type.
+        ' DebtReset ends as the summed face value of the slots of type 1, the type this form gives
+        ' bonds, or stays 0 if there is none. Slots 1 to 500 must exist in firm_Debt_Type.
         Dim trancheCount As Integer = 1
         For trancheCount = 1 To 500 Step 1
             If Simulation.firm_Debt_Type(Simulation.firm_User, trancheCount) = 1 Then
-                DebtReset = Simulation.firm_Debt_Facevalue(Simulation.firm_User, trancheCount)
+                DebtReset = DebtReset + Simulation.firm_Debt_Facevalue(Simulation.firm_User, trancheCount)
             End If
         Next
         ' Replaces the firm_Debt value read in the constructor, so the chart and the bond limit
@@ -193,15 +192,16 @@ Public Class RaiseCapitalForm
         totalSharesString = "Shares outstanding after issue: " & Convert.ToString(totalSharesOut)
         If Simulation.firm_Shares_Out(Simulation.firm_User) = 0 Then
             StockSharesoutLabel.Text = "No shares currently outstanding."
+        Else
+            StockSharesoutLabel.Text = totalSharesString
         End If
-        StockSharesoutLabel.Text = totalSharesString
 
         If StockNumericUpDown.Value + Simulation.firm_Shares_Out(Simulation.firm_User) <> 0 Then
             ' New shares are priced at the current price, so this works out to that price.
             ' Example: $20 × 1,000,000 plus 100,000 × $20, over 1,100,000 shares, is $20.
             exPostPrice = (Simulation.firm_Share_Price(Simulation.firm_User) * Simulation.firm_Shares_Out(Simulation.firm_User) + (Convert.ToDouble(StockNumericUpDown.Value)) * Simulation.firm_Share_Price(Simulation.firm_User)) / Convert.ToDouble(StockNumericUpDown.Value + Simulation.firm_Shares_Out(Simulation.firm_User))
         Else
-            exPostPrice = Simulation.firm_Share_Price(Simulation.firm_User) / Convert.ToDouble(StockNumericUpDown.Value)
+            exPostPrice = Simulation.firm_Share_Price(Simulation.firm_User) / Math.Max(1, Convert.ToDouble(StockNumericUpDown.Value))
         End If
         Stocklabel2.Text = "Par value: " & Convert.ToString(parValue)
         If Simulation.firm_Shares_Out(Simulation.firm_User) <> 0 Then
@@ -214,7 +214,7 @@ Public Class RaiseCapitalForm
             ' show $2,000,000.
             Stocklabel6.Text = "Inflow from stock issue:" & String.Format("${0:#,#}", Convert.ToDouble(StockNumericUpDown.Value) * Simulation.firm_Share_Price(Simulation.firm_User))
         ElseIf Simulation.firm_Shares_Out(Simulation.firm_User) = 0 Then
-            Stocklabel6.Text = "Inflow from stock issue:" & String.Format("${0:#,#}", (Simulation.firm_Share_Price(Simulation.firm_User) / Convert.ToDouble(StockNumericUpDown.Value)))
+            Stocklabel6.Text = "Inflow from stock issue:" & String.Format("${0:#,#}", Simulation.firm_Share_Price(Simulation.firm_User))
         End If
         StockNumericUpDown.Visible = True
 
@@ -224,30 +224,32 @@ Public Class RaiseCapitalForm
         ' Each bond adds $10,000 on top of the existing bond total. Example: 25 bonds on 300,000
         ' give 550,000 for the chart; the inflow is the new issue alone, 250,000.
         Debt = DebtReset + (BondNumericUpDownQty.Value * 10000)
-        Equity = Simulation.firm_RetainedEarnings(Simulation.firm_User) + Simulation.firm_CommonStock(Simulation.firm_User) + Simulation.firm_AdditionalPIC(Simulation.firm_User) - Debt
+        Equity = Simulation.firm_RetainedEarnings(Simulation.firm_User) + Simulation.firm_CommonStock(Simulation.firm_User) + Simulation.firm_AdditionalPIC(Simulation.firm_User)
         Bondlabel5.Text = "Inflow from bond issue:" & String.Format("${0:#,#}", BondNumericUpDownQty.Value * 10000)
         updateChart()
     End Sub
 
     Private Sub StockNumericUpDown_ValueChanged(sender As Object, e As EventArgs) Handles StockNumericUpDown.ValueChanged
-        Equity = EquityReset + StockNumericUpDown.Value
+        ' Equity grows by the cash the issue raises: shares times price, or the whole price at an IPO.
+        Equity = EquityReset + If(Simulation.firm_Shares_Out(Simulation.firm_User) = 0, Simulation.firm_Share_Price(Simulation.firm_User), StockNumericUpDown.Value * Simulation.firm_Share_Price(Simulation.firm_User))
         totalSharesOut = Simulation.firm_Shares_Out(Simulation.firm_User) + StockNumericUpDown.Value
         totalSharesString = "Shares outstanding after issue: " & Convert.ToString(totalSharesOut)
         If Simulation.firm_Shares_Out(Simulation.firm_User) = 0 Then
             StockSharesoutLabel.Text = "No shares currently outstanding."
+        Else
+            StockSharesoutLabel.Text = totalSharesString
         End If
-        StockSharesoutLabel.Text = totalSharesString
 
         If (StockNumericUpDown.Value + Simulation.firm_Shares_Out(Simulation.firm_User)) <> 0 Then
             exPostPrice = (Simulation.firm_Share_Price(Simulation.firm_User) * Simulation.firm_Shares_Out(Simulation.firm_User) + Convert.ToDouble(StockNumericUpDown.Value) * Simulation.firm_Share_Price(Simulation.firm_User)) / Convert.ToDouble(StockNumericUpDown.Value + Simulation.firm_Shares_Out(Simulation.firm_User))
         Else
-            exPostPrice = Simulation.firm_Share_Price(Simulation.firm_User) / Convert.ToDouble(StockNumericUpDown.Value)
+            exPostPrice = Simulation.firm_Share_Price(Simulation.firm_User) / Math.Max(1, Convert.ToDouble(StockNumericUpDown.Value))
         End If
 
         If Simulation.firm_Shares_Out(Simulation.firm_User) <> 0 Then
             stocklabel3.Text = "Share price (ex-ante/ex-post) " & String.Format("${0:#,#.00#}", Simulation.firm_Share_Price(Simulation.firm_User)) & "/" & String.Format("${0:#,#.00#}", exPostPrice)
         ElseIf Simulation.firm_Shares_Out(Simulation.firm_User) = 0 Then
-            stocklabel3.Text = "Share price (IPO) " & String.Format("${0:#,#.00#}", (Simulation.firm_Share_Price(Simulation.firm_User) / Convert.ToDouble(StockNumericUpDown.Value)))
+            stocklabel3.Text = "Share price (IPO) " & String.Format("${0:#,#.00#}", (Simulation.firm_Share_Price(Simulation.firm_User) / Math.Max(1, Convert.ToDouble(StockNumericUpDown.Value))))
         End If
 
         If Simulation.firm_Shares_Out(Simulation.firm_User) <> 0 Then
@@ -365,7 +367,7 @@ Public Class RaiseCapitalForm
                     Simulation.cashFlows_FA_NewEquity(Simulation.firm_User) = Simulation.cashFlows_FA_NewEquity(Simulation.firm_User) + Simulation.firm_Share_Price(Simulation.firm_User)
                 End If
                 ' Updated last because every Shares_Out test above must see the pre-issue count.
-                Simulation.firm_Shares_Out(Simulation.firm_User) = Simulation.firm_Shares_Out(Simulation.firm_User) + StockNumericUpDown.Value
+                Simulation.firm_Shares_Out(Simulation.firm_User) = Simulation.firm_Shares_Out(Simulation.firm_User) + sharesSold
                 Me.Dispose()
             End If
         End If

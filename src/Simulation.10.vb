@@ -203,6 +203,10 @@ Partial Public Class Simulation
                 End If
             End If
 
+            ' A production project that has produced the last of its reserves is switched off once
+            ' its final output is booked.
+            If (firm_Project_Type(i) = 3 Or firm_Project_Type(i) = 6) And firm_Project_Active(i) And land_Deposit_reserves(firm_Project_Xlocation(i), firm_Project_Ylocation(i)) = 0 Then firm_Project_Active(i) = False
+
             'determine if weather event occurred to pay to fix it
             If land_WeatherEvent(firm_Project_Xlocation(i), firm_Project_Ylocation(i)) <> 0 Then
                 'weather event damaged equipment, pay out cashes
@@ -297,8 +301,8 @@ Partial Public Class Simulation
         plateau = CInt(land_Deposit_plateau(firm_Project_Xlocation(pjct), firm_Project_Ylocation(pjct)))
         decay = land_Deposit_decay(firm_Project_Xlocation(pjct), firm_Project_Ylocation(pjct)) / 100
         ' rate starts at peak and is lowered below once existence exceeds plateau + 8 quarters.
-        ' The exponent counts from quarter 8, not from the end of the plateau. For example, with
-        ' plateau 4, decay 5 and existence 13, the rate is peak × e^(-0.25), about 0.78 × peak.
+        ' The exponent counts from the end of the plateau. For example, with plateau 4, decay 5
+        ' and existence 13, the rate is peak × e^(-0.05), about 0.95 × peak.
         rate = CInt(land_Deposit_rate(firm_Project_Xlocation(pjct), firm_Project_Ylocation(pjct)))
 
         'peak rate of the deposit, used for the projected costs
@@ -306,7 +310,7 @@ Partial Public Class Simulation
         tempGDType = land_Deposit_type(firm_Project_Xlocation(pjct), firm_Project_Ylocation(pjct))
 
         'adjust target production rates based on decay curve 
-        If firm_Project_Existence(pjct) > plateau + 8 Then rate = CInt(peakRate * Math.Exp(-decay * (firm_Project_Existence(pjct) - 8)))
+        If firm_Project_Existence(pjct) > plateau + 8 Then rate = CInt(peakRate * Math.Exp(-decay * (firm_Project_Existence(pjct) - plateau - 8)))
 
         ' A quarter is simulated as 91 days.
         Do While counter < 91 And Not stopProduction
@@ -345,7 +349,7 @@ Partial Public Class Simulation
                         tempProdOil += rate / 8 * firm_Project_Existence(pjct) * firm_Project_TargetProd(pjct)
                         tempProdGas += rate / 8 * firm_Project_Existence(pjct) * natGasbyprodRatio * firm_Project_TargetProd(pjct)
                     Else
-                        tempProdOil += rate
+                        tempProdOil += rate * firm_Project_TargetProd(pjct)
                         tempProdGas += rate * natGasbyprodRatio * firm_Project_TargetProd(pjct)
                     End If
 
@@ -366,15 +370,13 @@ Partial Public Class Simulation
         If tempGDType = 1 Then
             'determine if we will run out of oil
             If tempProdOil > land_Deposit_reserves(firm_Project_Xlocation(pjct), firm_Project_Ylocation(pjct)) Then
-                ' Output is capped at what remains, and the project is switched off. Because it is
-                ' now inactive, expenseProjectCosts books it through the inactive branch in this
-                ' same quarter.
+                ' Output is capped at what remains. The project stays active this quarter, so
+                ' expenseProjectCosts books the revenue of that output, and then switches it off.
                 tempProdOil = land_Deposit_reserves(firm_Project_Xlocation(pjct), firm_Project_Ylocation(pjct))
                 ' Zeroing the reserves here makes the guarded subtraction further down skip.
                 ' Without it, the capped amount would be taken a second time.
                 land_Deposit_reserves(firm_Project_Xlocation(pjct), firm_Project_Ylocation(pjct)) = 0 'set to zero for (1) display and (2)math
                 generateMsg("We have produced the last of the reserves at this location, project deactivated.", pjct)
-                firm_Project_Active(pjct) = False
             End If
 
         ElseIf tempGDType = 2 Then
@@ -383,7 +385,6 @@ Partial Public Class Simulation
                 tempProdGas = land_Deposit_reserves(firm_Project_Xlocation(pjct), firm_Project_Ylocation(pjct))
                 land_Deposit_reserves(firm_Project_Xlocation(pjct), firm_Project_Ylocation(pjct)) = 0
                 generateMsg("We have produced the last of the reserves at this location, project deactivated.", pjct)
-                firm_Project_Active(pjct) = False
             End If
 
         End If

@@ -120,7 +120,7 @@ Partial Public Class Simulation
             Case 2
                 development_cash = development_cash - (drillCostOnshore * no_of_ft_drilled)
             Case 5
-                development_cash = development_cash - (drillCostOnshore * (no_of_ft_drilled + land_OcnDepth(firm_Project_Xlocation(pjct), firm_Project_Ylocation(pjct))))
+                development_cash = development_cash - (drillCostOffshore * no_of_ft_drilled)
         End Select
 
         'post deposit information to the firm's knowledge

@@ -278,7 +278,7 @@ Partial Public Class Simulation
         labelstring = labelstring & "Global Oil Production (last quarter): " & String.Format("{0:#,#}", oilSupply + oilSupplyBase / 4) & "barrels" & vbNewLine
         labelstring = labelstring & "Global Gas Production (last quarter): " & String.Format("{0:#,#}", gasSupply + gasSupplybase / 4) & "mcf" & vbNewLine
         labelstring = labelstring & "Oil Price (per barrel): " & String.Format("${0:#,#.00#}", oilPrice) & " Gas Price (per mcf): " & String.Format("${0:#,#.00#}", gasPrice) & vbNewLine
-        labelstring = labelstring & firm_Ticker(firm_User) & " ROA: " & String.Format("{0:#,#.00#}%", firm_NetIncomeHistory(firm_User, 1) / firm_TotalAssets(firm_User)) & " Beta: " & String.Format("{0:#,#.00#}", firm_Beta(firm_User)) & " Z score:" & String.Format("{0:#,#.00#}", firm_ZScore(firm_User)) & vbNewLine
+        labelstring = labelstring & firm_Ticker(firm_User) & " ROA: " & String.Format("{0:#,#.00#}%", firm_NetIncomeHistory(firm_User, 1) / firm_TotalAssets(firm_User) * 100) & " Beta: " & String.Format("{0:#,#.00#}", firm_Beta(firm_User)) & " Z score:" & String.Format("{0:#,#.00#}", firm_ZScore(firm_User)) & vbNewLine
         labelstring = labelstring & "Cost of Equity: " & String.Format("{0:#,#.00#}%", firm_COE(firm_User) * 100) & " Cost of Debt: " & String.Format("{0:#,#.00#}%", firm_COD(firm_User) * 100) & vbNewLine
         labelstring = labelstring & "WACC: " & String.Format("{0:#,#.00#}%", firm_WACC(firm_User) * 100) & " g: " & String.Format("{0:#,#.00#}%", firm_g(firm_User) * 100) & vbNewLine
         labelstring = labelstring & "Covariance: " & String.Format("{0:#,#.00#}", firm_Covariance(firm_User)) & " Variance: " & String.Format("{0:#,#.00#}", firm_Variance(firm_User)) & vbNewLine
@@ -304,7 +304,7 @@ Partial Public Class Simulation
             labelstring = "NetInc and ROE History last 5 years" & vbNewLine
 
             For counter = 1 To 20
-                labelstring = labelstring & "NetInc: " & String.Format("${0:#,#.0#}", Firm_EquityHistory(firm_User, counter)) & " ROE: " & String.Format("{0:#,#.00#}%", firm_ROE(firm_User, counter) * 100) & vbNewLine
+                labelstring = labelstring & "NetInc: " & String.Format("${0:#,#.0#}", firm_NetIncomeHistory(firm_User, counter)) & " ROE: " & String.Format("{0:#,#.00#}%", firm_ROE(firm_User, counter) * 100) & vbNewLine
             Next
 
         End If

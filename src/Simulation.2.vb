@@ -220,16 +220,16 @@ Partial Public Class Simulation
         Me.Hide()
         Me.Show()
 
-        ' Control stays inside this loop until ExitSimulation is set, so Load does not return and
-        ' the lines after it run only once the loop has ended.
-        Call main_Engine()
-
         'set chart index history artificially
         weightedFirmIndexHistory(3) = 230
         ' weightedFirmIndexHistory must already hold at least four elements, or these writes
         ' throw.
         weightedFirmIndexHistory(2) = 230
         weightedFirmIndexHistory(1) = 230
+
+        ' Control stays inside this loop until ExitSimulation is set, so Load does not return while
+        ' the game runs.
+        Call main_Engine()
 
     End Sub
 

@@ -268,7 +268,7 @@ Partial Public Class Simulation
                 End If
             Next
             For countx = 1 To (lx - 1)
-                If land_Type(countx, ly) = 1 Then
+                If land_Type(countx, ly) = 4 Then
                     If land_Type(countx - 1, ly) = 0 Then
                         land_Type(countx - 1, ly) = 6
                         land_OcnDepth(countx - 1, ly) = initialcounter * 1000

@@ -244,6 +244,9 @@ Partial Public Class Simulation
             device.DrawString(dstr, boldfont, Brushes.DarkRed, 1, 672)
         End If
         pb.Image = surface
+        pn1.Dispose() : pn2.Dispose() : pn3.Dispose() : oc1.Dispose() : oc2.Dispose()
+        rv1.Dispose() : rv2.Dispose() : rv3.Dispose() : rvr.Dispose()
+        normalfont.Dispose() : boldfont.Dispose() : fnt.Dispose()
 
     End Sub
     ''' <summary>
@@ -291,13 +294,14 @@ Partial Public Class Simulation
             If firm_Project_Xlocation(i) = (mapx + mouseX) And firm_Project_Ylocation(i) = (mapy + mouseY) And firm_Project_Owner(i) = firm_User Then
                 clickSelect = True
                 n = n + 1
-                p(n) = i
+                If n <= 10 Then p(n) = i
             End If
         Next
         If clickSelect = True And n = 1 Then
             clickProject = p(1)
             ManageProjectsForm.Show()
         ElseIf clickSelect = True And n > 1 Then
+            clickProject = p(1)
             For i = 1 To Math.Min(n, 10)
                 If firm_Project_Active(p(i)) = True Then clickProject = p(i)
             Next
@@ -349,11 +353,11 @@ Partial Public Class Simulation
     Private Sub Simulation_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         If e.KeyChar = "z" Or e.KeyChar = "Z" Then
             Call simulation_End_Turn()
-        ElseIf e.KeyChar = "O" Or e.KeyChar = "o" And debugO = False Then
+        ElseIf (e.KeyChar = "O" Or e.KeyChar = "o") And debugO = False Then
             debugO = True
-        ElseIf e.KeyChar = "S" Or e.KeyChar = "s" And debugO = True And debugs = False Then
+        ElseIf (e.KeyChar = "S" Or e.KeyChar = "s") And debugO = True And debugs = False Then
             debugs = True
-        ElseIf e.KeyChar = "U" Or e.KeyChar = "u" And debugO = True And debugs = True Then
+        ElseIf (e.KeyChar = "U" Or e.KeyChar = "u") And debugO = True And debugs = True Then
             debugu = True
         ElseIf e.KeyChar = "1" And debugMode = True Then
             firm_User = 1
@@ -365,7 +369,7 @@ Partial Public Class Simulation
             firm_User = 4
         ElseIf e.KeyChar = "5" And debugMode = True Then
             firm_User = 5
-        ElseIf e.KeyChar = "i" Or e.KeyChar = "I" And debugMode = True Then
+        ElseIf (e.KeyChar = "i" Or e.KeyChar = "I") And debugMode = True Then
             Select Case audit
                 Case False : audit = True
                 Case True : audit = False

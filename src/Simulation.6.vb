@@ -47,8 +47,8 @@ Partial Public Class Simulation
                                 firm_Cash(da) = firm_Cash(da) - firm_Debt_Facevalue(da, i)
                                 firm_Cash(da) = firm_Cash(da) - (firm_Debt_Facevalue(da, i) * firm_Debt_Rate(da, i))
                                 incomeStatement_InterestExp(da) = incomeStatement_InterestExp(da) + firm_Debt_Facevalue(da, i) * firm_Debt_Rate(da, i)
-                                ' This is assigned, not added to.
-                                cashFlows_FA_DebtRpd(da) = -1 * firm_Debt_Facevalue(da, i)
+                                ' Added to, so bonds maturing in the same quarter are all counted.
+                                cashFlows_FA_DebtRpd(da) = cashFlows_FA_DebtRpd(da) + -1 * firm_Debt_Facevalue(da, i)
                                 firm_Debt_Type(da, i) = Nothing
                             ElseIf firm_Debt_TermRemaining(da, i) > 1 And Not (firm_Debt_EvenQuarterIssued(da, i)) And simulation_Quarter Mod 2 = 0 Then
                                 firm_Debt_TermRemaining(da, i) = firm_Debt_TermRemaining(da, i) - 1
@@ -58,7 +58,7 @@ Partial Public Class Simulation
                                 firm_Cash(da) = firm_Cash(da) - firm_Debt_Facevalue(da, i)
                                 firm_Cash(da) = firm_Cash(da) - (firm_Debt_Facevalue(da, i) * firm_Debt_Rate(da, i))
                                 incomeStatement_InterestExp(da) = incomeStatement_InterestExp(da) + firm_Debt_Facevalue(da, i) * firm_Debt_Rate(da, i)
-                                cashFlows_FA_DebtRpd(da) = -1 * firm_Debt_Facevalue(da, i)
+                                cashFlows_FA_DebtRpd(da) = cashFlows_FA_DebtRpd(da) + -1 * firm_Debt_Facevalue(da, i)
                                 firm_Debt_Type(da, i) = Nothing
                             End If
                         Case 2 'loan
@@ -253,6 +253,7 @@ Partial Public Class Simulation
                     End If
                 Next
                 Dim invests As Boolean = True 'will investigate places to invest into or not
+                Dim draws As Integer = 0
                 Dim expsNo As Integer = 0
                 ' Inactive exploration projects already handed to development still count here.
                 For cnt = 1 To numberOfMyProjects
@@ -280,11 +281,15 @@ Partial Public Class Simulation
                         min_dist = 1
                     End If
                     ' Draws random cells until it hits one this firm has marked 4 in
-                    ' ai_ReservesMap within the row band.
+                    ' ai_ReservesMap within the row band. The draws of all passes this turn stop at
+                    ' one per map cell, so a map with no such cell left, or none that can be taken,
+                    ' ends the search.
                     Do
                         chkX = CInt(Rand(1, lx))
                         chkY = CInt(Rand(min_dist, max_Dist))
-                    Loop Until ai_ReservesMap(i, chkX, chkY) = 4 '<- 4's are the places thought OK to work.
+                        draws = draws + 1
+                    Loop Until ai_ReservesMap(i, chkX, chkY) = 4 Or draws > lx * ly '<- 4's are the places thought OK to work.
+                    If ai_ReservesMap(i, chkX, chkY) <> 4 Then Exit While
                     'Once located, this denotes the strike-location.
                     '        seeing if prior research says it is likely we have strike
                     '            Create a project if it seems to make sense.
@@ -308,7 +313,7 @@ Partial Public Class Simulation
                             expsNo = expsNo + 1
                             'place others in a square grid around places: partially placing some projects into here too; by claiming some other eligible spots are being developed
                             For y1 = Math.Max(chkY - 3, 1) To Math.Min(chkY + 3, ly)
-                                For x1 = Math.Max(chkX - 3, 1) To Math.Min(chkX + 3, ly)
+                                For x1 = Math.Max(chkX - 3, 1) To Math.Min(chkX + 3, lx)
                                     If land_Type(x1, y1) = 4 Then
                                         If firm_Cash(i) > ai_CashCshn(i) + ai_BudgetExpOffsh + ai_BudgetDevOffsh + ai_BudgetProOffsh + ai_CashExpThisturn + cashflows_ChangeRecent(i) * -1 _
                                             And otherFirmsHere(i, x1, y1) = False _
@@ -425,9 +430,9 @@ Partial Public Class Simulation
         firm_Project_Ylocation(proj) = y
         firm_Project_Existence(proj) = 1
         firm_Project_Quarterly_Cost(proj) = -1 * (resFLBcost + resFLIcost * ai_RiskAppetite(firm))
-        ' Book value is written down by cost / 1600 each quarter. Example: cost 16000 gives 10 per
-        ' quarter.
-        firm_Project_Quarterly_Depreciation(proj) = resBuildingCost / (4 * 400)
+        ' Book value is written down by cost / 160 each quarter, over the 40-year life. Example:
+        ' cost 16000 gives 100 per quarter.
+        firm_Project_Quarterly_Depreciation(proj) = resBuildingCost / (4 * 40)
         firm_Project_T1Flows(proj) = -1 * resBuildingCost
         ' Costs are stored negative and expenses positive. Example: building cost 1000 and
         ' quarterly cost -50 give T1Costs -1050 and T1Expenses 50.

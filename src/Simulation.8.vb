@@ -170,8 +170,9 @@ Partial Public Class Simulation
                     dummy = PV(firm_COD(c), firm_Debt_TermRemaining(c, d), firm_Debt_Facevalue(c, d) * firm_Debt_Rate(c, d))
                     'calculate present value of lump sum, or par value payment
                     dummy2 = PV(firm_COD(c), firm_Debt_TermRemaining(c, d), 0, firm_Debt_Facevalue(c, d))
-                    'add up sum of debt for ending market value
-                    firm_MVDebt(c) = firm_MVDebt(c) + dummy + dummy2
+                    'add up sum of debt for ending market value; PV gives a payment received as a
+                    'negative value, so both are subtracted
+                    firm_MVDebt(c) = firm_MVDebt(c) - dummy - dummy2
                 End If
             Next
         Next
@@ -279,10 +280,10 @@ Partial Public Class Simulation
                     graphDummy = "'" & firm_Ticker(c) & "'," & String.Format("{0:R}", firm_Earnings(c)) _
                                 & String.Format(",{0:R}", firm_WACC(c)) & String.Format(",{0:R}", firm_g(c)) & String.Format(",{0:R}", dummy) _
                                 & String.Format(",{0:R}", firm_MarketCap(c)) & vbCrLf
+                    lastGraphDummy = DebugForm.DebugTextBox.Text
+                    graphDummy = graphDummy & lastGraphDummy
+                    DebugForm.DebugTextBox.Text = graphDummy
                 End If
-                lastGraphDummy = DebugForm.DebugTextBox.Text
-                graphDummy = graphDummy & lastGraphDummy
-                DebugForm.DebugTextBox.Text = graphDummy
             End If
 
         Next

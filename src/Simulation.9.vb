@@ -156,6 +156,7 @@ Partial Public Class Simulation
             NewExplorationForm.Show()
         ElseIf land_Type(mapx + mouseX, mapy + mouseY) = 5 Then
             MsgBox("You cannot start exploration projects in cities!")
+            projectReinitialize(new_Project)
         Else
             NewExplorationForm.Show()
         End If

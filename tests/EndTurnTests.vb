@@ -70,6 +70,27 @@ Public Class EndTurnTests
                  Assert.StartsWith("Economy: " & s.economyState, info)
                  Assert.Contains(String.Format("Oil Price (per barrel): ${0:#,#.00#}", s.oilPrice), info)
                  Assert.Contains("ACM ROA: ", info)
+                 s.firm_NetIncomeHistory(s.firm_User, 1) = 50000
+                 s.firm_TotalAssets(s.firm_User) = 1000000
+                 Run("MarketInformationToolStripMenuItem_Click", s, EventArgs.Empty)
+                 Assert.Contains("ACM ROA: 5.00%", Messages.Last())
+             End Sub)
+    End Sub
+
+    <Fact>
+    Sub TheIndexHistoryIsSeededWhileTheGameRuns()
+        Play(Sub()
+                 Dim seeded = 0.0
+                 Dim look As New System.Windows.Forms.Timer With {.Interval = 10}
+                 AddHandler look.Tick, Sub()
+                                           For Each map In Application.OpenForms.OfType(Of Simulation)()
+                                               If Not map.ExitSimulation And map.Text.Contains(" - Acme Oil ") Then seeded = map.weightedFirmIndexHistory(2)
+                                           Next
+                                       End Sub
+                 look.Start()
+                 NewGame()
+                 look.Stop()
+                 Assert.Equal(230.0, seeded)
              End Sub)
     End Sub
 
@@ -153,6 +174,67 @@ Public Class EndTurnTests
                  Assert.Equal(s.start_Cash - 1060000, s.firm_Cash(1))
                  Assert.Equal(0, s.firm_Debt_Type(1, 1))
                  Assert.Equal(-1000000.0, s.cashFlows_FA_DebtRpd(1))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Sub BondsMaturingInOneQuarterAreAllCountedAsRepaid()
+        Play(Sub()
+                 Dim s = NewGame()
+                 For Each f In {1, s.firm_User}
+                     For d = 1 To 2
+                         s.firm_No_Debts(f) = 2
+                         s.firm_Debt_Type(f, d) = 1
+                         s.firm_Debt_Facevalue(f, d) = 1000000
+                         s.firm_Debt_Rate(f, d) = 0.03
+                         s.firm_Debt_TermRemaining(f, d) = 1
+                     Next
+                 Next
+                 s.simulation_Quarter = 2
+                 Run("generate_AIFinStatements")
+                 Assert.Equal(-2000000.0, s.cashFlows_FA_DebtRpd(1))
+                 EndTurn()
+                 Assert.Contains("-2,000,000", s.CF_amt(s.firm_User))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Sub AnAIFirmWithNoSiteLeftToExploreEndsItsTurnAndOneNearTheEastEdgeFillsItsGrid()
+        Dim ended = Task.Run(Sub()
+                                 Play(Sub()
+                                          Dim s = NewGame()
+                                          For f = 1 To s.no_Firms
+                                              For x = 1 To s.lx
+                                                  For y = 1 To s.ly
+                                                      s.ai_ReservesMap(f, x, y) = 1
+                                                  Next
+                                              Next
+                                          Next
+                                          For x = s.lx - 3 To s.lx
+                                              For y = 60 To 62
+                                                  s.land_Type(x, y) = 1
+                                                  s.ai_ReservesMap(1, x, y) = 4
+                                              Next
+                                          Next
+                                          ' An oil price under 2 allows one exploration a turn, with its grid.
+                                          s.oilPrice = 1.5
+                                          EndTurn()
+                                          Assert.Equal(2, s.simulation_Quarter)
+                                          Dim east = Enumerable.Range(1, 5000).Count(Function(j) s.firm_Project_Owner(j) = 1 And s.firm_Project_Xlocation(j) >= s.lx - 3)
+                                          Assert.True(east > 1)
+                                      End Sub)
+                             End Sub).Wait(300000)
+        Assert.True(ended)
+    End Sub
+
+    <Fact>
+    Sub AnAIResearchSiteDepreciatesOverItsFortyYears()
+        Play(Sub()
+                 Dim s = NewGame()
+                 Dim c = City()
+                 Run("ai_ActivateRes", 1, c.X, c.Y)
+                 Dim slot = Array.IndexOf(s.firm_Project_Owner, 1)
+                 Assert.Equal(s.resBuildingCost / 160, s.firm_Project_Quarterly_Depreciation(slot))
              End Sub)
     End Sub
 

@@ -3,10 +3,6 @@ Imports WindowsApplication1
 
 Public Class ExportTests
 
-    Private Shared Function Field(ByVal form As Object, ByVal name As String) As Object
-        Return form.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static).GetValue(form)
-    End Function
-
     Private Shared Function Exported(ByVal form As Form, ByVal sheet As Integer) As Excel.Worksheet
         CType(form.Controls.Find("ExportButton", True)(0), Button).PerformClick()
         Return CType(Field(form, "obj_Book"), Excel.Workbook).Worksheets(sheet)

@@ -43,6 +43,7 @@ Module Game
         Cursor.Position = New Drawing.Point(0, 0)
         Answer = DialogResult.No
         t.SetApartmentState(ApartmentState.STA)
+        t.IsBackground = True
         t.Start()
         t.Join()
         If failure IsNot Nothing Then Throw New Exception("Play failed", failure)
@@ -145,6 +146,11 @@ Module Game
         Forms.NewDevelopmentForm.DepthNumericUpDown.Value = depth
         Forms.NewDevelopmentForm.Button2.PerformClick()
         Return slot
+    End Function
+
+    ''' <summary>Reads a form's own field, a private one too.</summary>
+    Function Field(ByVal form As Object, ByVal name As String) As Object
+        Return form.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.Static).GetValue(form)
     End Function
 
     Function Run(ByVal name As String, ParamArray args() As Object) As Object

@@ -10,8 +10,10 @@ Public Class ManageTests
     Sub ManageProjectsPagesThroughThePlayersProjectsBothWays()
         Play(Sub()
                  Dim s = NewGame()
+                 s.mapx = 50 : s.mapy = 50
                  Run("ManageProjectsToolStripMenuItem_Click", s, EventArgs.Empty)
                  Assert.Equal("No active projects.", Messages.Last())
+                 Assert.Equal({50, 50}, {s.mapx, s.mapy})
                  Dim first = Explore(OilField(300))
                  Dim lab = Explore(PlainLand())
                  Run("ManageProjectsToolStripMenuItem_Click", s, EventArgs.Empty)
@@ -52,6 +54,58 @@ Public Class ManageTests
                  Assert.Equal(cash + book, s.firm_Cash(s.firm_User))
                  Assert.Equal(book, CDbl(s.cashFlows_IA_AssetSales(s.firm_User)))
                  Assert.Equal(0, s.firm_Project_Owner(slot))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Sub AClickOnASquareOfElevenIdleProjectsOpensTheFirst()
+        Play(Sub()
+                 Dim s = NewGame()
+                 Dim p = PlainLand()
+                 For slot = 1 To 11
+                     s.firm_Project_Owner(slot) = s.firm_User
+                     s.firm_Project_Type(slot) = 1
+                     s.firm_Project_Xlocation(slot) = p.X
+                     s.firm_Project_Ylocation(slot) = p.Y
+                     s.firm_Project_Existence(slot) = 2
+                 Next
+                 s.clickProject = 99
+                 Aim(p)
+                 Run("pb_Click", s, New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0))
+                 Assert.Equal(1, s.clickProject)
+                 Assert.Equal("Project 1 of 11", Forms.ManageProjectsForm.Label1.Text)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Sub GasIsShownInMcfTheSetRateAsSetAndAnIdleLeaseWithItsOwnCost()
+        Play(Sub()
+                 Dim s = NewGame()
+                 Dim p = OilField(300)
+                 s.land_Deposit_type(p.X, p.Y) = 2
+                 s.land_Deposit_reserves(p.X, p.Y) = 5000000
+                 s.firm_Project_Owner(1) = s.firm_User
+                 s.firm_Project_Type(1) = 3
+                 s.firm_Project_Active(1) = True
+                 s.firm_Project_Asset_Life(1) = 99
+                 s.firm_Project_Xlocation(1) = p.X
+                 s.firm_Project_Ylocation(1) = p.Y
+                 s.firm_Project_TargetProd(1) = 0.57
+                 s.firm_Project_GasProduced(1) = 100000
+                 s.firm_Project_Quarterly_Depreciation(1) = 0.5
+                 Dim q = PlainLand()
+                 s.firm_Project_Owner(2) = s.firm_User
+                 s.firm_Project_Type(2) = 1
+                 s.firm_Project_Asset_Lease(2) = True
+                 s.firm_Project_Xlocation(2) = q.X
+                 s.firm_Project_Ylocation(2) = q.Y
+                 s.firm_Project_Quarterly_InctvCost(2) = -5000
+                 Run("ManageProjectsToolStripMenuItem_Click", s, EventArgs.Empty)
+                 Dim form = Forms.ManageProjectsForm
+                 Assert.Contains("Mcf gas remaining: 5,000,000" & vbNewLine, Shown())
+                 Assert.Equal(57D, form.ProNumericUpDown.Value)
+                 form.NextProjectButton.PerformClick()
+                 Assert.EndsWith("Net cash flows -5,000" & vbNewLine, form.CashflowTextBox.Text)
              End Sub)
     End Sub
 
@@ -131,6 +185,7 @@ Public Class ManageTests
                                 Return before - s.firm_Cash(s.firm_User)
                             End Function
                  Assert.Equal(0.0, paid())
+                 Assert.True(s.firm_MVDebt(s.firm_User) > 0)
                  Assert.Contains("300,000", s.BS_amt(s.firm_User))
                  Assert.Equal(coupon, paid(), 4)
                  Assert.Equal(1, s.firm_Debt_TermRemaining(s.firm_User, 1))
@@ -158,6 +213,55 @@ Public Class ManageTests
                  Next
                  Dim amt = s.BS_amt(s.firm_User).Split(vbNewLine).Select(Function(a) Val(a.Replace(",", ""))).ToArray()
                  Assert.Equal(amt(4) + amt(10), amt(14) + amt(17) + amt(22))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Sub TheCapitalStructurePieAddsEachIssueToItsOwnSide()
+        Play(Sub()
+                 Dim s = NewGame()
+                 EndTurn()
+                 For Each issue In {1, 2}
+                     Run("DevelopmentToolStripMenuItem_Click", s, EventArgs.Empty)
+                     Forms.RaiseCapitalForm.BondNumericUpDownQty.Value = 100
+                     Forms.RaiseCapitalForm.RaiseCapitalButton.PerformClick()
+                 Next
+                 s.firm_Share_Price(s.firm_User) = 20
+                 s.firm_MarketCap(s.firm_User) = 50000000
+                 s.firm_Shares_Out(s.firm_User) = 1000000
+                 Run("DevelopmentToolStripMenuItem_Click", s, EventArgs.Empty)
+                 Dim form = Forms.RaiseCapitalForm
+                 Dim pie = form.CapitalStructureChart.Series("Capital Structure")
+                 Dim equity = s.firm_RetainedEarnings(s.firm_User) + s.firm_CommonStock(s.firm_User) + s.firm_AdditionalPIC(s.firm_User)
+                 form.BondNumericUpDownQty.Value = 10
+                 Assert.Equal({2100000.0, equity}, {pie.Points(0).YValue, pie.Points(1).YValue})
+                 form.StockRadioButton.Checked = True
+                 form.StockNumericUpDown.Value = 10000
+                 Assert.Equal({2000000.0, equity + 200000}, {pie.Points(0).YValue, pie.Points(1).YValue})
+             End Sub)
+    End Sub
+
+    <Fact>
+    Sub APublicFirmsStockIssueAddsOnlyTheSharesTheMarketTakes()
+        Play(Sub()
+                 Dim s = NewGame()
+                 EndTurn()
+                 s.firm_Public(s.firm_User) = True
+                 s.firm_Shares_Out(s.firm_User) = 1000000
+                 s.firm_Share_Price(s.firm_User) = 20
+                 s.firm_MarketCap(s.firm_User) = 20000000
+                 s.balanceSheet_RetainedEarnings(s.firm_User) = 0
+                 s.balanceSheet_ShareholdersEquity(s.firm_User) = 1000000
+                 s.firm_TotalAssets(s.firm_User) = 1000000
+                 Run("DevelopmentToolStripMenuItem_Click", s, EventArgs.Empty)
+                 Dim form = Forms.RaiseCapitalForm
+                 form.StockRadioButton.Checked = True
+                 form.StockNumericUpDown.Value = 50000
+                 Dim cash = s.firm_Cash(s.firm_User)
+                 form.RaiseCapitalButton.PerformClick()
+                 Assert.StartsWith("Not all shares sold in offering!  Sold 20000 of 50000 offered.", Messages.Last())
+                 Assert.Equal(cash + 20000 * 20, s.firm_Cash(s.firm_User))
+                 Assert.Equal(1020000, s.firm_Shares_Out(s.firm_User))
              End Sub)
     End Sub
 

@@ -224,8 +224,95 @@ Public Class ProjectTests
                  s.executePro(5)
                  Assert.Equal(1000L, s.firm_Project_OilProduced(5))
                  Assert.Equal(0L, s.land_Deposit_reserves(p.X, p.Y))
-                 Assert.False(s.firm_Project_Active(5))
                  Assert.Equal(1000L, s.firm_Inventroy_Oil(s.firm_User))
+                 s.expenseProjectCosts()
+                 Assert.Equal(1000 * s.oilPrice + s.firm_Project_GasProduced(5) * s.gasPrice, s.incomeStatement_Revenue(s.firm_User), 6)
+                 Assert.False(s.firm_Project_Active(5))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Sub ProductionPastItsRampKeepsToItsTargetAndDeclinesFromThePlateausEnd()
+        Play(Sub()
+                 Dim s = NewGame()
+                 Dim p = OilField(300)
+                 s.land_Deposit_decay(p.X, p.Y) = 10
+                 s.land_WeatherEvent(p.X, p.Y) = 0
+                 s.accidentRate = 0
+                 s.firm_Project_Owner(5) = s.firm_User
+                 s.firm_Project_Type(5) = 3
+                 s.firm_Project_Active(5) = True
+                 s.firm_Project_Xlocation(5) = p.X
+                 s.firm_Project_Ylocation(5) = p.Y
+                 s.firm_Project_Existence(5) = 10 + 9
+                 s.firm_Project_TargetProd(5) = 0.5
+                 s.firm_Project_Equipment_Quality(5) = 15
+                 s.executePro(5)
+                 Dim rate = CInt(2000 * Math.Exp(-0.1))
+                 Assert.Equal(91L * rate \ 2, s.firm_Project_OilProduced(5))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Sub AnOffshoreDevelopmentPaysTheOffshoreRateForTheFeetItDrills()
+        Play(Sub()
+                 Dim s = NewGame()
+                 Dim x = 200, y = 90
+                 s.land_Type(x, y) = 4
+                 s.land_OcnDepth(x, y) = 2755
+                 s.land_WeatherEvent(x, y) = 0
+                 s.accidentRate = 0
+                 s.firm_Project_Owner(5) = s.firm_User
+                 s.firm_Project_Type(5) = 5
+                 s.firm_Project_Active(5) = True
+                 s.firm_Project_Xlocation(5) = x
+                 s.firm_Project_Ylocation(5) = y
+                 s.firm_Project_TargetDepth(5) = 5000
+                 s.firm_Project_Equipment_Quality(5) = 15
+                 s.executeDev(5)
+                 Assert.Equal(1183, s.land_WellDepth(x, y))
+                 Assert.Equal(460 * 5000 + 2755 - 460 * 1183, s.firm_Project_ActQuarterly_Cost(5))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Sub OwnedAssetsShowATaxBenefitAtTheTaxRateAndReusedOnesAreNotBoughtAgain()
+        Play(Sub()
+                 Dim s = NewGame()
+                 Dim idle = Sub(type As Integer)
+                                s.firm_Project_Owner(4990 + type) = s.firm_User
+                                s.firm_Project_Type(4990 + type) = type
+                                s.firm_Project_Asset_Life(4990 + type) = 5
+                                s.firm_Project_Equipment_Quality(4990 + type) = 3
+                            End Sub
+                 Dim reused = Sub(form As Form, benefit As Integer, share As Double)
+                                  Dim amounts = CType(Field(form, "costAmt"), Double())
+                                  Assert.Equal(Math.Round(Field(form, "incTxRt") * share, 2), amounts(benefit))
+                                  Assert.Equal(Field(form, "quarterlyOutflows"), Field(form, "initialOutflows"))
+                                  form.Close()
+                              End Sub
+                 Dim p = OilField(300)
+                 Explore(p)
+                 Dim drilled = Develop(p, 1000)
+                 EndTurn()
+                 s.firm_Project_Asset_Life(drilled) = 0
+                 Answer = DialogResult.Yes
+                 idle(7)
+                 Aim(City())
+                 Run("ResearchToolStripMenuItem_Click", s, EventArgs.Empty)
+                 reused(Forms.NewResearchForm, 3, s.resBuildingCost / 160)
+                 idle(3)
+                 Aim(p)
+                 Run("ProductionToolStripMenuItem1_Click", s, EventArgs.Empty)
+                 Dim production = Forms.NewProductionForm
+                 reused(production, 6, (Field(production, "eqptBaseCost") + 3 * Field(production, "eqptIncCost")) / 56)
+                 idle(2)
+                 Dim q = OilField(300)
+                 Explore(q)
+                 Aim(q)
+                 Run("DevelopmentToolStripMenuItem1_Click", s, EventArgs.Empty)
+                 Dim development = Forms.NewDevelopmentForm
+                 reused(development, 4, (Field(development, "eqptBaseCost") + 3 * Field(development, "eqptIncCost")) / 32)
              End Sub)
     End Sub
 

@@ -11,16 +11,23 @@ Namespace Excel
     <ComVisible(True), ProgId("Excel.Application")>
     Public Class Application
         Public Property Visible As Boolean
-        Public ReadOnly Property Workbooks As New Workbooks
+        ''' <summary>The sheets a new workbook gets; one, as in Excel's own default.</summary>
+        Public Property SheetsInNewWorkbook As Integer = 1
+        Public ReadOnly Property Workbooks As New Workbooks(Me)
     End Class
 
     Public Class Workbooks
         Private Shared added As Integer
+        Private ReadOnly application As Application
 
-        ''' <summary>A new workbook with three sheets, Book1, Book2 and so on in this run.</summary>
+        Friend Sub New(ByVal application As Application)
+            Me.application = application
+        End Sub
+
+        ''' <summary>A new workbook with SheetsInNewWorkbook sheets, Book1, Book2 and so on in this run.</summary>
         Public Function Add() As Workbook
             added += 1
-            Return New Workbook("Book" & added)
+            Return New Workbook("Book" & added, application.SheetsInNewWorkbook)
         End Function
     End Class
 
@@ -28,9 +35,9 @@ Namespace Excel
         Public ReadOnly Property Name As String
         Private ReadOnly sheets As New List(Of Worksheet)
 
-        Friend Sub New(ByVal name As String)
+        Friend Sub New(ByVal name As String, ByVal sheetCount As Integer)
             Me.Name = name
-            For i = 1 To 3
+            For i = 1 To sheetCount
                 sheets.Add(New Worksheet(Me, "Sheet" & i))
             Next
         End Sub
