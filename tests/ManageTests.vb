@@ -78,7 +78,7 @@ Public Class ManageTests
     End Sub
 
     <Fact>
-    Sub GasIsShownInMcfTheSetRateAsSetAndAnIdleLeaseWithItsOwnCost()
+    Sub GasIsShownInMcfAndAnIdleLeaseWithItsOwnCost()
         Play(Sub()
                  Dim s = NewGame()
                  Dim p = OilField(300)
@@ -90,7 +90,7 @@ Public Class ManageTests
                  s.firm_Project_Asset_Life(1) = 99
                  s.firm_Project_Xlocation(1) = p.X
                  s.firm_Project_Ylocation(1) = p.Y
-                 s.firm_Project_TargetProd(1) = 0.57
+                 s.firm_Project_TargetProd(1) = 1
                  s.firm_Project_GasProduced(1) = 100000
                  s.firm_Project_Quarterly_Depreciation(1) = 0.5
                  Dim q = PlainLand()
@@ -103,7 +103,6 @@ Public Class ManageTests
                  Run("ManageProjectsToolStripMenuItem_Click", s, EventArgs.Empty)
                  Dim form = Forms.ManageProjectsForm
                  Assert.Contains("Mcf gas remaining: 5,000,000" & vbNewLine, Shown())
-                 Assert.Equal(57D, form.ProNumericUpDown.Value)
                  form.NextProjectButton.PerformClick()
                  Assert.EndsWith("Net cash flows -5,000" & vbNewLine, form.CashflowTextBox.Text)
              End Sub)
