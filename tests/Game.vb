@@ -130,6 +130,16 @@ Module Game
         Return p
     End Function
 
+    ''' <summary>Gives the player a project of the given type on a sector, active unless told otherwise.</summary>
+    Sub UserProject(ByVal slot As Integer, ByVal type As Integer, ByVal p As Drawing.Point, Optional ByVal active As Boolean = True)
+        Dim s = Sim()
+        s.firm_Project_Owner(slot) = s.firm_User
+        s.firm_Project_Type(slot) = type
+        s.firm_Project_Active(slot) = active
+        s.firm_Project_Xlocation(slot) = p.X
+        s.firm_Project_Ylocation(slot) = p.Y
+    End Sub
+
     ''' <summary>Right-click > New Project > Exploration on the sector, then Begin.</summary>
     Function Explore(ByVal p As Drawing.Point) As Integer
         Aim(p)

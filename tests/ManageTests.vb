@@ -63,10 +63,7 @@ Public Class ManageTests
                  Dim s = NewGame()
                  Dim p = PlainLand()
                  For slot = 1 To 11
-                     s.firm_Project_Owner(slot) = s.firm_User
-                     s.firm_Project_Type(slot) = 1
-                     s.firm_Project_Xlocation(slot) = p.X
-                     s.firm_Project_Ylocation(slot) = p.Y
+                     UserProject(slot, 1, p, False)
                      s.firm_Project_Existence(slot) = 2
                  Next
                  s.clickProject = 99
@@ -84,21 +81,14 @@ Public Class ManageTests
                  Dim p = OilField(300)
                  s.land_Deposit_type(p.X, p.Y) = 2
                  s.land_Deposit_reserves(p.X, p.Y) = 5000000
-                 s.firm_Project_Owner(1) = s.firm_User
-                 s.firm_Project_Type(1) = 3
-                 s.firm_Project_Active(1) = True
+                 UserProject(1, 3, p)
                  s.firm_Project_Asset_Life(1) = 99
-                 s.firm_Project_Xlocation(1) = p.X
-                 s.firm_Project_Ylocation(1) = p.Y
                  s.firm_Project_TargetProd(1) = 1
                  s.firm_Project_GasProduced(1) = 100000
                  s.firm_Project_Quarterly_Depreciation(1) = 0.5
                  Dim q = PlainLand()
-                 s.firm_Project_Owner(2) = s.firm_User
-                 s.firm_Project_Type(2) = 1
+                 UserProject(2, 1, q, False)
                  s.firm_Project_Asset_Lease(2) = True
-                 s.firm_Project_Xlocation(2) = q.X
-                 s.firm_Project_Ylocation(2) = q.Y
                  s.firm_Project_Quarterly_InctvCost(2) = -5000
                  Run("ManageProjectsToolStripMenuItem_Click", s, EventArgs.Empty)
                  Dim form = Forms.ManageProjectsForm

@@ -213,11 +213,7 @@ Public Class ProjectTests
                  Dim s = NewGame()
                  Dim p = OilField(300)
                  s.land_Deposit_reserves(p.X, p.Y) = 1000
-                 s.firm_Project_Owner(5) = s.firm_User
-                 s.firm_Project_Type(5) = 3
-                 s.firm_Project_Active(5) = True
-                 s.firm_Project_Xlocation(5) = p.X
-                 s.firm_Project_Ylocation(5) = p.Y
+                 UserProject(5, 3, p)
                  s.firm_Project_Existence(5) = 9
                  s.firm_Project_TargetProd(5) = 1
                  s.firm_Project_Equipment_Quality(5) = 15
@@ -239,11 +235,7 @@ Public Class ProjectTests
                  s.land_Deposit_decay(p.X, p.Y) = 10
                  s.land_WeatherEvent(p.X, p.Y) = 0
                  s.accidentRate = 0
-                 s.firm_Project_Owner(5) = s.firm_User
-                 s.firm_Project_Type(5) = 3
-                 s.firm_Project_Active(5) = True
-                 s.firm_Project_Xlocation(5) = p.X
-                 s.firm_Project_Ylocation(5) = p.Y
+                 UserProject(5, 3, p)
                  s.firm_Project_Existence(5) = 10 + 9
                  s.firm_Project_TargetProd(5) = 0.5
                  s.firm_Project_Equipment_Quality(5) = 15
@@ -262,11 +254,7 @@ Public Class ProjectTests
                  s.land_OcnDepth(x, y) = 2755
                  s.land_WeatherEvent(x, y) = 0
                  s.accidentRate = 0
-                 s.firm_Project_Owner(5) = s.firm_User
-                 s.firm_Project_Type(5) = 5
-                 s.firm_Project_Active(5) = True
-                 s.firm_Project_Xlocation(5) = x
-                 s.firm_Project_Ylocation(5) = y
+                 UserProject(5, 5, New Drawing.Point(x, y))
                  s.firm_Project_TargetDepth(5) = 5000
                  s.firm_Project_Equipment_Quality(5) = 15
                  s.executeDev(5)
