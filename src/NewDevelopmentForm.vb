@@ -205,7 +205,6 @@ Public Class NewDevelopmentForm
     End Sub
 
     Private Sub updateCostSheet()
-        Dim initOutflow As Integer
         Dim costString As String
         Dim lineBreak As String
         Dim modulusDist As Integer

@@ -138,11 +138,9 @@ Partial Public Class Simulation
 
     Private Sub executeAI()
 
-        Dim toGetSome As Integer = 0
         Dim listOfMyProjects(5000) As Integer
         Dim numberOfMyProjects As Integer = 0
 
-        Dim firmNo As Integer
         Dim ownedProjectCount As Integer = 0
         'looping through firms
         '    figuring out what projects they have (goes up to 5000 projects)
@@ -151,7 +149,7 @@ Partial Public Class Simulation
         AppliedToFirms(1, no_Firms, 1, , "AI is investing in projects")
         For y = 1 To ly
             For x = 1 To lx
-                If CInt(land_Type(x, y)) = 5 Then 'intermediate or final storage location
+                If land_Type(x, y) = 5 Then 'intermediate or final storage location
                     locationThereCnt = locationThereCnt + 1
                     locationsThere(locationThereCnt) = x
                     locationsThereY(locationThereCnt) = y
@@ -192,7 +190,7 @@ Partial Public Class Simulation
                     If firm_Project_Type(listOfMyProjects(cnt)) = 2 Then
                         ' A development moves on only if it struck, the cell still holds reserves,
                         ' and shale is no obstacle for this firm.
-                        If firm_Project_Strike(listOfMyProjects(cnt)) = True And CLng(land_Deposit_reserves(firm_Project_Xlocation(listOfMyProjects(cnt)), firm_Project_Ylocation(listOfMyProjects(cnt)))) > 0 And shaleProblems(i, firm_Project_Xlocation(listOfMyProjects(cnt)), firm_Project_Ylocation(listOfMyProjects(cnt))) = False Then 'if has potential
+                        If firm_Project_Strike(listOfMyProjects(cnt)) = True And land_Deposit_reserves(firm_Project_Xlocation(listOfMyProjects(cnt)), firm_Project_Ylocation(listOfMyProjects(cnt))) > 0 And shaleProblems(i, firm_Project_Xlocation(listOfMyProjects(cnt)), firm_Project_Ylocation(listOfMyProjects(cnt))) = False Then 'if has potential
                             If ai_Pro_PosCBA(i, firm_Project_Xlocation(listOfMyProjects(cnt)), firm_Project_Ylocation(listOfMyProjects(cnt))) = True Then 'if ecconomical
                                 ' Affordability test used throughout: cash must exceed the
                                 ' cushion, plus the budget for the step, plus cash already
@@ -218,7 +216,7 @@ Partial Public Class Simulation
                         End If
                         '            active off-shore development
                     ElseIf firm_Project_Type(listOfMyProjects(cnt)) = 5 Then
-                        If firm_Project_Strike(listOfMyProjects(cnt)) = True And CLng(land_Deposit_reserves(firm_Project_Xlocation(listOfMyProjects(cnt)), firm_Project_Ylocation(listOfMyProjects(cnt)))) > 0 And shaleProblems(i, firm_Project_Xlocation(listOfMyProjects(cnt)), firm_Project_Ylocation(listOfMyProjects(cnt))) = False Then 'if has potential
+                        If firm_Project_Strike(listOfMyProjects(cnt)) = True And land_Deposit_reserves(firm_Project_Xlocation(listOfMyProjects(cnt)), firm_Project_Ylocation(listOfMyProjects(cnt))) > 0 And shaleProblems(i, firm_Project_Xlocation(listOfMyProjects(cnt)), firm_Project_Ylocation(listOfMyProjects(cnt))) = False Then 'if has potential
                             If ai_Pro_PosCBA(i, firm_Project_Xlocation(listOfMyProjects(cnt)), firm_Project_Ylocation(listOfMyProjects(cnt))) = True Then 'if ecconomical
                                 If firm_Cash(i) > ai_CashCshn(i) + ai_BudgetProOffsh + ai_CashExpThisturn + cashflows_ChangeRecent(i) * -1 Then
                                     firm_Project_Active(listOfMyProjects(cnt)) = False
@@ -233,7 +231,7 @@ Partial Public Class Simulation
                 For cnt = 1 To numberOfMyProjects
                     'Developments getting started.
                     If firm_Project_Type(listOfMyProjects(cnt)) = 1 Then
-                        If firm_Project_Find(listOfMyProjects(cnt)) And CLng(land_Deposit_reserves(firm_Project_Xlocation(listOfMyProjects(cnt)), firm_Project_Ylocation(listOfMyProjects(cnt)))) > 0 Then
+                        If firm_Project_Find(listOfMyProjects(cnt)) And land_Deposit_reserves(firm_Project_Xlocation(listOfMyProjects(cnt)), firm_Project_Ylocation(listOfMyProjects(cnt))) > 0 Then
                             If firm_Cash(i) > ai_CashCshn(i) + ai_BudgetDevOnsh + ai_CashExpThisturn + cashflows_ChangeRecent(i) * -1 Then
                                 ' Deactivating the exploration project is what lets the
                                 ' abandonment loop below remove it once Existence > 1.
@@ -243,7 +241,7 @@ Partial Public Class Simulation
                         End If
 
                     ElseIf firm_Project_Type(listOfMyProjects(cnt)) = 4 Then
-                        If firm_Project_Find(listOfMyProjects(cnt)) And CLng(land_Deposit_reserves(firm_Project_Xlocation(listOfMyProjects(cnt)), firm_Project_Ylocation(listOfMyProjects(cnt)))) > 0 Then
+                        If firm_Project_Find(listOfMyProjects(cnt)) And land_Deposit_reserves(firm_Project_Xlocation(listOfMyProjects(cnt)), firm_Project_Ylocation(listOfMyProjects(cnt))) > 0 Then
                             If firm_Cash(i) > ai_CashCshn(i) + ai_BudgetDevOffsh + ai_CashExpThisturn + cashflows_ChangeRecent(i) * -1 Then
                                 firm_Project_Active(listOfMyProjects(cnt)) = False
                                 ai_ActivateDev(i, firm_Project_Xlocation(listOfMyProjects(cnt)), firm_Project_Ylocation(listOfMyProjects(cnt)))
@@ -412,7 +410,6 @@ Partial Public Class Simulation
     End Sub
 
     Public Sub ai_ActivateRes(ByVal firm As Integer, ByVal x As Integer, ByVal y As Integer)    'user module: generates the project and fills in the parameters.
-        Dim assetType As Integer
         Dim dist As Integer = CInt(cityDistanceFrom(x, y))
 
         Dim proj As Integer = CInt(newProjectSlot())
@@ -480,9 +477,7 @@ Partial Public Class Simulation
     End Function
 
     Private Sub ai_ActivateExp(ByVal firm As Integer, ByVal x As Integer, ByVal y As Integer)    'user module: generates the project and fills in the parameters.
-        Dim assetType As Integer
         Dim dist As Integer = CInt(cityDistanceFrom(x, y))
-        Dim cap As Integer
         Dim proj As Integer = CInt(newProjectSlot())
         firm_Project_Owner(proj) = firm
         ' Onshore cells become type 1 exploration projects, land type 4 becomes type 4.

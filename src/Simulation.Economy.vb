@@ -21,7 +21,7 @@ Partial Public Class Simulation
         'calculate COE
         Dim StockRt(no_Firms) As Double
         Dim stockRtChange(no_Firms, 300) As Double
-        Dim dummy, dummy2, thiscap, lastcap, thisshare As Double
+        Dim dummy, dummy2 As Double
 
         Dim f, graphDummy, lastGraphDummy As String
         dummy = 0
@@ -32,7 +32,6 @@ Partial Public Class Simulation
         lastGraphDummy = ""
         graphDummy = ""
 
-        Dim j As Integer
         Dim c As Integer
         Dim k As Integer
 
@@ -318,7 +317,7 @@ Partial Public Class Simulation
     ''' such as "Depression", leave the index and both effects unchanged.
     ''' </summary>
     Private Sub simulate_Index()
-        Dim yd, i, i2 As Integer
+        Dim yd, i2 As Integer
         Dim indexChangeMagnitude As Double
 
         Dim indexperiodmean As Double
@@ -415,7 +414,6 @@ Partial Public Class Simulation
    Private Sub simulate_OilGasDemand()
         Dim oilConsumption, gasConsumption As Double
         Dim r As Integer
-        Dim indexChangeMagnitude As Double
 
         ' Consumption per quarter is the demand share times a quarter of annual GDP. It then uses
         ' whatever demand effect simulate_Index last set.

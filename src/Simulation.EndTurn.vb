@@ -44,8 +44,6 @@ Partial Public Class Simulation
 
     Public Sub initialize_AI_Firm(ByVal vlu As Integer)
 
-        Dim a As Integer, c As Integer
-
         ' The AI cash cushion scales with risk appetite, for example 3 gives 3,000,000. The user
         ' firm's cushion is fixed at 6,000,000.
         ai_RiskAppetite(vlu) = Rand(1, 5)

@@ -173,8 +173,6 @@ Partial Public Class Simulation
                 dstr = dstr & "C: " & String.Format("{0:#,#.0000000#}", firm_Covariance(i)) & " V: " & String.Format("{0:#,#.0000000#}", firm_Variance(i)) & " B: " & String.Format("{0:#,#.0000000#}", firm_Beta(i)) & " WACC " & String.Format("{0:#,#.0000000#}", firm_WACC(i)) & " g: " & String.Format("{0:#,#.0000000#}", firm_g(i)) & vbCrLf
             Next
         End If
-        Dim czx As Integer = 0
-        Dim czy As Integer = 0
         Dim cityFont As New Font("Arial", 12, FontStyle.Regular)
         Dim ftn As New System.Drawing.SolidBrush(System.Drawing.Color.DarkGoldenrod)
         ' City names are placed one tile right and down from their square, the same as project

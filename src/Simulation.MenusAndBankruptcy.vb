@@ -9,8 +9,6 @@ Partial Public Class Simulation
     ''' </summary>
     Public Function projectLocationTechCheck()
 
-        Dim yMin As Integer, yMax As Integer
-        Dim xMin As Integer, xMax As Integer
         Dim xMinWtr As Integer, xMaxWtr As Integer
         Dim yMinWtr As Integer, yMaxWtr As Integer
         Dim xloc As Integer, yloc As Integer
