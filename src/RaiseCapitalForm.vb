@@ -49,9 +49,7 @@ Public Class RaiseCapitalForm
     End Sub
 
     Private Sub RaiseCapitalForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim strHelp As String = ""
-        strHelp = "Notes: Raising capital with a stock offering is only available if the market is receptive.  Your firm's board will only approve one stock issue per turn, and repeated stock issues may signal investors of a cash flow problem.  Bond issues are always available, with interest rates influenced by the likelihood of your firm to default."
-        RaiseCapitalTextBox.Text = strHelp
+        RaiseCapitalTextBox.Text = "Notes: Raising capital with a stock offering is only available if the market is receptive.  Your firm's board will only approve one stock issue per turn, and repeated stock issues may signal investors of a cash flow problem.  Bond issues are always available, with interest rates influenced by the likelihood of your firm to default."
 
         ' DebtReset ends as the summed face value of the slots of type 1, the type this form gives
         ' bonds, or stays 0 if there is none. Slots 1 to 500 must exist in firm_Debt_Type.

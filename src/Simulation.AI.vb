@@ -29,8 +29,8 @@ Partial Public Class Simulation
                 incomeStatement_OperExpense(da) = incomeStatement_ExpExpense(da) + incomeStatement_DevExpense(da) + incomeStatement_ProExpense(da) + incomeStatement_ProDDnA(da) + incomeStatement_RandDExpense(da) + incomeStatement_DeprExpense(da)
                 incomeStatement_OperatingProfit(da) = incomeStatement_Revenue(da) - incomeStatement_ExpExpense(da) - incomeStatement_DevExpense(da) - incomeStatement_ProExpense(da) - incomeStatement_RandDExpense(da) - incomeStatement_ProDDnA(da) - incomeStatement_DeprExpense(da)
                 For i = 1 To 500
-                    Dim comegetsome As Integer = firm_Debt_Type(da, i)
-                    Select Case comegetsome
+                    Dim debtType As Integer = firm_Debt_Type(da, i)
+                    Select Case debtType
                         Case 1 'bonds
                             ' Bonds pay every second quarter. Those flagged EvenQuarterIssued pay
                             ' when the quarter is odd, the rest when it is even. TermRemaining
@@ -115,8 +115,8 @@ Partial Public Class Simulation
                 For i = 1 To 500
                     ' This runs after the payment loop, so a bond that matured this quarter
                     ' already has Type cleared and is left off the balance sheet.
-                    Dim comegetsome2 As Integer = firm_Debt_Type(da, i)
-                    Select Case comegetsome2
+                    Dim debtType As Integer = firm_Debt_Type(da, i)
+                    Select Case debtType
                         Case 1 'da bonds
                             ' TermRemaining counts half-yearly payments, so 2 or fewer means the
                             ' bond is repaid within about four quarters and is shown as current.
@@ -350,8 +350,8 @@ Partial Public Class Simulation
                     ' Example: cash 400 allows a new site only while fewer than 4 exist.
                     If resCnt < firm_Cash(i) * 0.01 And resCnt < 6 Then 'arbitrary level of cash reserve
                         'go over all locations and the number of waste disposal places
-                        Dim randonomo As Integer = CInt(Rand(1, locationThereCnt))
-                        ai_ActivateRes(i, locationsThere(randonomo), locationsThereY(randonomo))
+                        Dim cityIndex As Integer = CInt(Rand(1, locationThereCnt))
+                        ai_ActivateRes(i, locationsThere(cityIndex), locationsThereY(cityIndex))
                     End If
                 End If
 
@@ -461,15 +461,15 @@ Partial Public Class Simulation
         End If
     End Function
     Public Function otherFirmsHere(ByVal firm As Integer, ByVal x As Integer, ByVal y As Integer)
-        Dim likeMe As Boolean = False
+        Dim othersHere As Boolean = False
         For i = 1 To 5000
             ' Storage sites and the firm's own projects do not count. All 5000 slots are scanned
             ' on every call.
             If firm_Project_Xlocation(i) = x And firm_Project_Ylocation(i) = y And firm_Project_Type(i) <> 7 And firm_Project_Owner(i) <> firm Then
-                likeMe = True
+                othersHere = True
             End If
         Next
-        If likeMe = True Then
+        If othersHere = True Then
             Return True
         Else
             Return False

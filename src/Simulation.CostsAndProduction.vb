@@ -446,7 +446,7 @@ Partial Public Class Simulation
         ' executeProjects to have run first in the quarter.
         firm_Project_GasProduced(pjct) = tempProdGas
         '========save the output numbers here=============
-        firm_Inventroy_Oil(firm_Project_Owner(pjct)) += tempProdOil
+        firm_Inventory_Oil(firm_Project_Owner(pjct)) += tempProdOil
         firm_Inventory_Gas(firm_Project_Owner(pjct)) += tempProdGas
         'update market supply figures
         oilSupply += tempProdOil

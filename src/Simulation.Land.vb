@@ -54,7 +54,7 @@ Partial Public Class Simulation
 
         ' Firm indexes 1 to 5 are fixed. This relies on firm_User holding the index passed above,
         ' so the other four become AI firms.
-        For loopind = 1 To 5
+        For loopind = 1 To no_Firms
             If loopind = firm_User Then
             Else
                 initialize_AI_Firm(loopind)
@@ -495,7 +495,7 @@ Partial Public Class Simulation
             Case Is = 1 ' click the left of the screen gently pans
                 If formsVisible() = False Then mapx = mapx - 1
                 If mapx < 0 Then mapx = 0
-            Case Is = 60 'click the right of the screen gently pans
+            Case Is = scx 'click the right of the screen gently pans
                 If formsVisible() = False Then mapx = mapx + 1
                 If mapx > (lx - scx) Then mapx = (lx - scx)
         End Select
@@ -505,7 +505,7 @@ Partial Public Class Simulation
             Case Is = 1 ' click the top of the screen gently pans
                 If formsVisible() = False Then mapy = mapy - 1
                 If mapy < 0 Then mapy = 0
-            Case Is = 35 'click the bottom of the screen gently pans
+            Case Is = scy 'click the bottom of the screen gently pans
                 If formsVisible() = False Then mapy = mapy + 1
                 If mapy > (ly - scy) Then mapy = (ly - scy)
         End Select

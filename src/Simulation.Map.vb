@@ -328,7 +328,7 @@ Partial Public Class Simulation
             Case 1
                 mapx = mapx - 10
                 If mapx < 0 Then mapx = 0
-            Case 60
+            Case scx
                 mapx = mapx + 10
                 If mapx > lx - scx Then mapx = lx - scx
         End Select
@@ -337,7 +337,7 @@ Partial Public Class Simulation
             Case 1
                 mapy = mapy - 10
                 If mapy < 0 Then mapy = 0
-            Case 35
+            Case scy
                 mapy = mapy + 10
                 If mapy > ly - scy Then mapy = ly - scy
         End Select

@@ -176,7 +176,7 @@ Partial Public Class Simulation
     Private Sub ProductionToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProductionToolStripMenuItem1.Click
 
         Dim proj As Integer
-        Dim proj_San As Boolean = False
+        Dim struckDevelopment As Boolean = False
         Dim locationCheck As Boolean
 
         If checkOpenWindows() = True Then
@@ -199,7 +199,7 @@ Partial Public Class Simulation
 
                     Case 2, 5
 
-                        If firm_Project_Strike(proj) = True Then proj_San = True
+                        If firm_Project_Strike(proj) = True Then struckDevelopment = True
 
                 End Select
 
@@ -208,9 +208,9 @@ Partial Public Class Simulation
         Next
 
         'check resources remain in area
-        If land_Deposit_feasibility(mapx + mouseX, mapy + mouseY) = 2 And firm_Techlevel(firm_User) < 6 Then proj_San = False
+        If land_Deposit_feasibility(mapx + mouseX, mapy + mouseY) = 2 And firm_Techlevel(firm_User) < 6 Then struckDevelopment = False
 
-        If proj_San = False Then
+        If struckDevelopment = False Then
             proj = MsgBox("Production projects may only be started on development projects where feasible reserves exist.")
         Else
             If land_Type(mapx + mouseX, mapy + mouseY) = 5 Then 'is x,y location a city
@@ -374,8 +374,7 @@ Public Sub auditor()
         Dim se As Double
         Dim proj As Integer
 
-        ' Audits firms 1 through 5 regardless of no_Firms.
-        For firm = 1 To 5
+        For firm = 1 To no_Firms
 
             assets = balanceSheet_FixedAssets_Total(firm) + firm_Cash(firm)
             se = balanceSheet_ShareholdersEquity(firm) + balanceSheet_RetainedEarnings(firm)
@@ -448,12 +447,12 @@ Public Sub auditor()
 
         AnimateTimer.Enabled = False
 
-        Dim franchise As Boolean = False
+        Dim chapter7 As Boolean = False
 
         ' When reached from bankruptcyCheck, cash is negative, so the Chapter 7 branch runs.
-        If firm_Cash(firm_User) < 0 Then franchise = True
+        If firm_Cash(firm_User) < 0 Then chapter7 = True
 
-        If franchise = False Then
+        If chapter7 = False Then
 
             MsgBox("You successfully restructured buy auctioning assets and repaying creditors.  Your firm has exited Chapter 11 as a private company.")
             firm_Public(firm_User) = False
@@ -484,15 +483,12 @@ Public Sub auditor()
 
         AnimateTimer.Enabled = False
 
-        Dim comment As String
-        Dim franchise As Boolean = False
+        Dim chapter7 As Boolean = False
         Dim counter As Integer
 
-        Dim projWDsc As Boolean = False
 
         counter = 1
-        comment = firm_Name(firm) & " has defaulted.  They are initiating Chapter 11 proceedings."
-        MsgBox(comment)
+        MsgBox(firm_Name(firm) & " has defaulted.  They are initiating Chapter 11 proceedings.")
 
         For proj = 1 To 5000
 
@@ -520,12 +516,12 @@ Public Sub auditor()
 
         ' Cash of exactly 0 counts as solvent here, so the firm takes the Chapter 11 path.
         If firm_Cash(firm) < 0 Then
-            franchise = True
+            chapter7 = True
             firm_Chapter7(firm) = True
         End If
 
 
-        If franchise = False Then
+        If chapter7 = False Then
 
             MsgBox(firm_Name(firm) & " restructured buy auctioning assets and repaying creditors.  They have exited Chapter 11 as a private company.")
             ' The firm survives as a private company with its financial statements flagged for

@@ -511,9 +511,8 @@ Partial Public Class Simulation
 
     Private Sub DevelopmentToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DevelopmentToolStripMenuItem1.Click
 
-        Dim mentalcheck As Boolean = False        'Confirmation dialogue if any blind drilling detected
+        Dim explored As Boolean = False        'Without exploration here, blind drilling must be confirmed
         Dim pj As Integer
-        Dim resultbox As Integer
         Dim yesno As Integer
 
         If checkOpenWindows() = True Then
@@ -528,16 +527,15 @@ Partial Public Class Simulation
                 If firm_Project_Owner(pj) = firm_User And firm_Project_Xlocation(pj) = mapx + mouseX And firm_Project_Ylocation(pj) = mapy + mouseY Then
                     Select Case firm_Project_Type(pj)
                         Case 1, 4
-                            mentalcheck = True
+                            explored = True
                     End Select
                 End If
             Next
 
-            If mentalcheck = False Then
-                'The below is used to provide the player with a waiver before initiating a mental check
+            If explored = False Then
+                'The below is used to provide the player with a waiver before blind drilling
                 yesno = MessageBox.Show("Blind drilling is recommended only as a last resort. Are you sure you wish to continue developing?", "New Development Project", MessageBoxButtons.YesNo)
-                resultbox = yesno
-                If resultbox = DialogResult.Yes Then
+                If yesno = DialogResult.Yes Then
                 Else
                     Exit Sub
                 End If

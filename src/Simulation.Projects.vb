@@ -425,12 +425,8 @@ Partial Public Class Simulation
     Public Function msgHeader(ByVal Pjct As Integer)
         'Accepts a project ID number then returns a string with the project name and the current date
 
-        Dim tmp As String
-
         ' For a project named Kraken in year 3, quarter 2, this gives "[Kraken 3 Q2]: ".
-        tmp = "[" + firm_Project_Name(Pjct) + " " + Convert.ToString(simulation_Year) + " Q" + Convert.ToString(simulation_Quarter) + "]: "
-
-        Return tmp
+        Return "[" + firm_Project_Name(Pjct) + " " + Convert.ToString(simulation_Year) + " Q" + Convert.ToString(simulation_Quarter) + "]: "
     End Function
 
     ''' <summary>

@@ -291,7 +291,7 @@ Partial Public Class Simulation
     Public firm_Cash(no_Firms) As Double            'Money value available to user.  For AI, consolidate capitalization to sporadic thinking, rather than continued thought.
 
     Public firm_Inventory_Gas(no_Firms) As Int64            'Amount of gas product recovered in this firm's possession.
-    Public firm_Inventroy_Oil(no_Firms) As Int64            'Amount of oil product recovered in this firm's possession.
+    Public firm_Inventory_Oil(no_Firms) As Int64            'Amount of oil product recovered in this firm's possession.
 
     'Identifies the usefullness and skill applied to the firms project areas.
     Public firm_No_Projects As Integer          'Sum total of projects the firm has at present.

@@ -220,7 +220,7 @@ Public Class ProjectTests
                  s.executePro(5)
                  Assert.Equal(1000L, s.firm_Project_OilProduced(5))
                  Assert.Equal(0L, s.land_Deposit_reserves(p.X, p.Y))
-                 Assert.Equal(1000L, s.firm_Inventroy_Oil(s.firm_User))
+                 Assert.Equal(1000L, s.firm_Inventory_Oil(s.firm_User))
                  s.expenseProjectCosts()
                  Assert.Equal(1000 * s.oilPrice + s.firm_Project_GasProduced(5) * s.gasPrice, s.incomeStatement_Revenue(s.firm_User), 6)
                  Assert.False(s.firm_Project_Active(5))
