@@ -51,9 +51,9 @@ Public Class FinancialStatementsForm
         'Populates arrays with statement data
 
         Dim i As Integer = 1
-        Dim str1, str2, str3 As String
-        str2 = ""
-        str1 = ""
+        Dim amtString, descString, titleString As String
+        descString = ""
+        amtString = ""
         Dim quarter As Integer = 0
         'Grabs Current Quarter
         quarter = Simulation.simulation_Quarter
@@ -62,16 +62,16 @@ Public Class FinancialStatementsForm
             quarter = 4
         End If
         'Generates the statement heading, based on what quarter we're doing
-        str3 = Simulation.firm_Name(Simulation.firm_User) + vbCrLf + "Balance Sheet" + vbCrLf + "on "
+        titleString = Simulation.firm_Name(Simulation.firm_User) + vbCrLf + "Balance Sheet" + vbCrLf + "on "
         Select Case quarter
             Case 1
-                str3 = str3 + "March 31, " + Convert.ToString(Simulation.simulation_Year) + " Q1"
+                titleString = titleString + "March 31, " + Convert.ToString(Simulation.simulation_Year) + " Q1"
             Case 2
-                str3 = str3 + "June 30, " + Convert.ToString(Simulation.simulation_Year) + " Q2"
+                titleString = titleString + "June 30, " + Convert.ToString(Simulation.simulation_Year) + " Q2"
             Case 3
-                str3 = str3 + "September 30, " + Convert.ToString(Simulation.simulation_Year) + " Q3"
+                titleString = titleString + "September 30, " + Convert.ToString(Simulation.simulation_Year) + " Q3"
             Case 4
-                str3 = str3 + " December 31, " + Convert.ToString(Simulation.simulation_Year) + " Q4"
+                titleString = titleString + " December 31, " + Convert.ToString(Simulation.simulation_Year) + " Q4"
         End Select
         descStringArray(1) = "Current Assets"
         amtStringArray(1) = ""
@@ -181,14 +181,14 @@ Public Class FinancialStatementsForm
         ' Only rows 1 to 23 are joined for display. If a line is added above, this bound must grow
         ' with it.
         Do While j <= 23
-            str2 = str2 + descStringArray(j) + vbNewLine
-            str1 = str1 + amtStringArray(j) + vbNewLine
+            descString = descString + descStringArray(j) + vbNewLine
+            amtString = amtString + amtStringArray(j) + vbNewLine
             j = j + 1
         Loop
         'Set Balance Sheet Title, Description, and Amount Global Strings to these respective buffer strings.
-        Simulation.BS_buffer_title(Simulation.firm_User) = str3
-        Simulation.BS_desc(Simulation.firm_User) = str2
-        Simulation.BS_amt(Simulation.firm_User) = str1
+        Simulation.BS_buffer_title(Simulation.firm_User) = titleString
+        Simulation.BS_desc(Simulation.firm_User) = descString
+        Simulation.BS_amt(Simulation.firm_User) = amtString
     End Sub
     Private Sub displayBalanceSheet()
         StatementLabel.Text = Simulation.BS_buffer_title(Simulation.firm_User)
@@ -208,9 +208,9 @@ Public Class FinancialStatementsForm
         'Populates arrays with statement data
 
         Dim i As Integer = 1
-        Dim str1, str2, str3 As String
-        str2 = ""
-        str1 = ""
+        Dim amtString, descString, titleString As String
+        descString = ""
+        amtString = ""
         Dim quarter As Integer = 0
         'Grabs Current Quarter
         quarter = Simulation.simulation_Quarter
@@ -219,16 +219,16 @@ Public Class FinancialStatementsForm
             quarter = 4
         End If
         'Generates the statement heading, based on what quarter we're doing
-        str3 = Simulation.firm_Name(Simulation.firm_User) + vbCrLf + "Statement of Cash Flows" + vbCrLf + "For "
+        titleString = Simulation.firm_Name(Simulation.firm_User) + vbCrLf + "Statement of Cash Flows" + vbCrLf + "For "
         Select Case quarter
             Case 1
-                str3 = str3 + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
+                titleString = titleString + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
             Case 2
-                str3 = str3 + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
+                titleString = titleString + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
             Case 3
-                str3 = str3 + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
+                titleString = titleString + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
             Case 4
-                str3 = str3 + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
+                titleString = titleString + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
         End Select
         descStringArray(1) = "Net Income"
         amtStringArray(1) = String.Format("{0:#,#}", Simulation.incomeStatement_NetIncome(Simulation.firm_User))
@@ -279,14 +279,14 @@ Public Class FinancialStatementsForm
         ' Only rows 1 to 12 are joined for display; keep this bound in step with the last row
         ' filled above.
         Do While j <= 12
-            str2 = str2 + descStringArray(j) + vbNewLine
-            str1 = str1 + amtStringArray(j) + vbNewLine
+            descString = descString + descStringArray(j) + vbNewLine
+            amtString = amtString + amtStringArray(j) + vbNewLine
             j = j + 1
         Loop
         'Set Cash Flow Title, Description, and Amount Global Strings to these respective buffer strings.
-        Simulation.CF_buffer_title(Simulation.firm_User) = str3
-        Simulation.CF_desc(Simulation.firm_User) = str2
-        Simulation.CF_amt(Simulation.firm_User) = str1
+        Simulation.CF_buffer_title(Simulation.firm_User) = titleString
+        Simulation.CF_desc(Simulation.firm_User) = descString
+        Simulation.CF_amt(Simulation.firm_User) = amtString
     End Sub
     Sub displayCashFlows()
         StatementLabel.Text = Simulation.CF_buffer_title(Simulation.firm_User)
@@ -301,11 +301,11 @@ Public Class FinancialStatementsForm
     ''' report.
     ''' </summary>
     Sub generateIncomeStatement()
-        Dim str1, str2, str3 As String
-        str3 = ""
+        Dim amtString, descString, titleString As String
+        titleString = ""
         Dim i As Integer = 1
-        str2 = ""
-        str1 = ""
+        descString = ""
+        amtString = ""
         Dim quarter As Integer = 0
         'Grabs Current Quarter
         quarter = Simulation.simulation_Quarter
@@ -315,16 +315,16 @@ Public Class FinancialStatementsForm
 
         End If
         'Generates the statement heading, based on what quarter we're doing
-        str3 = Simulation.firm_Name(Simulation.firm_User) + vbCrLf + "Income Statement" + vbCrLf + "For "
+        titleString = Simulation.firm_Name(Simulation.firm_User) + vbCrLf + "Income Statement" + vbCrLf + "For "
         Select Case quarter
             Case 1
-                str3 = str3 + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
+                titleString = titleString + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
             Case 2
-                str3 = str3 + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
+                titleString = titleString + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
             Case 3
-                str3 = str3 + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
+                titleString = titleString + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
             Case 4
-                str3 = str3 + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
+                titleString = titleString + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
         End Select
         descStr(1) = "Revenue"
         amtStr(1) = String.Format("{0:#,#}", Simulation.incomeStatement_Revenue(Simulation.firm_User))
@@ -424,8 +424,8 @@ Public Class FinancialStatementsForm
         ' Only rows 1 to 16 are joined for display; keep this bound in step with the last row
         ' filled above.
         Do While j <= 16
-            str2 = str2 + descStr(j) + vbNewLine
-            str1 = str1 + amtStr(j) + vbNewLine
+            descString = descString + descStr(j) + vbNewLine
+            amtString = amtString + amtStr(j) + vbNewLine
             j = j + 1
         Loop
 
@@ -445,9 +445,9 @@ Public Class FinancialStatementsForm
             Simulation.firm_AdditionalPIC(Simulation.firm_User) = 0
         End If
         'Set Income Statement Title, Description, and Amount Global Strings to these respective buffer strings.
-        Simulation.IS_buffer_title(Simulation.firm_User) = str3
-        Simulation.IS_desc(Simulation.firm_User) = str2
-        Simulation.IS_amt(Simulation.firm_User) = str1
+        Simulation.IS_buffer_title(Simulation.firm_User) = titleString
+        Simulation.IS_desc(Simulation.firm_User) = descString
+        Simulation.IS_amt(Simulation.firm_User) = amtString
     End Sub
     Sub displayIncomeStatement()
         StatementLabel.Text = Simulation.IS_buffer_title(Simulation.firm_User)
@@ -489,28 +489,28 @@ Public Class FinancialStatementsForm
         obj_Sheet = obj_Book.Worksheets(1)
         obj_Book.worksheets(1).Name = "Balance Sheet"
 
-        Dim str1 As String
+        Dim titleString As String
         'Set Quarter to 4 if currently 0 (year-end and Q1=0)
         If quarter = 0 Then
             quarter = 4
         End If
         'Generates the statement heading, based on what quarter we're doing
-        str1 = Simulation.firm_Name(Simulation.firm_User) + vbCrLf + "Balance Sheet" + vbCrLf + "on "
+        titleString = Simulation.firm_Name(Simulation.firm_User) + vbCrLf + "Balance Sheet" + vbCrLf + "on "
         Select Case quarter - 1
             Case 0
-                str1 = str1 + "March 31, " + Convert.ToString(Simulation.simulation_Year) + " Q1"
+                titleString = titleString + "March 31, " + Convert.ToString(Simulation.simulation_Year) + " Q1"
             Case 1
-                str1 = str1 + "June 30, " + Convert.ToString(Simulation.simulation_Year) + " Q2"
+                titleString = titleString + "June 30, " + Convert.ToString(Simulation.simulation_Year) + " Q2"
             Case 2
-                str1 = str1 + "September 30, " + Convert.ToString(Simulation.simulation_Year) + " Q3"
+                titleString = titleString + "September 30, " + Convert.ToString(Simulation.simulation_Year) + " Q3"
             Case 3
-                str1 = str1 + " December 31, " + Convert.ToString(Simulation.simulation_Year - 1) + " Q4"
+                titleString = titleString + " December 31, " + Convert.ToString(Simulation.simulation_Year - 1) + " Q4"
         End Select
         ' The heading is written into both A1 and A2. The array written next replaces A2.
         Dim r As Object = obj_Sheet.Range("A1", "A2")
         r.columnwidth = 45
         r.font.bold = True
-        r.value = str1
+        r.value = titleString
         r = Nothing
         ' Row 0 of the statement array is never filled, so A2 gets an empty row and the statement
         ' lines start at A3. The target range has 50 rows and 2 columns, so only array rows 0 to
@@ -525,21 +525,21 @@ Public Class FinancialStatementsForm
 
         End If
 
-        str1 = Simulation.firm_Name(Simulation.firm_User) + vbCrLf + "Income Statement" + vbCrLf + "For "
+        titleString = Simulation.firm_Name(Simulation.firm_User) + vbCrLf + "Income Statement" + vbCrLf + "For "
         Select Case quarter - 1
             Case 0
-                str1 = str1 + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
+                titleString = titleString + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
             Case 1
-                str1 = str1 + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
+                titleString = titleString + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
             Case 2
-                str1 = str1 + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
+                titleString = titleString + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
             Case 3
-                str1 = str1 + Convert.ToString(Simulation.simulation_Year - 1) + " Q" + Convert.ToString(quarter)
+                titleString = titleString + Convert.ToString(Simulation.simulation_Year - 1) + " Q" + Convert.ToString(quarter)
         End Select
         Dim r2 As Object = obj_Sheet.Range("A1", "A2")
         r2.columnwidth = 45
         r2.font.bold = True
-        r2.value = str1
+        r2.value = titleString
         r2 = Nothing
         obj_Sheet.Range("A2", "B51") = IncomeStatement
         obj_Sheet = obj_Book.worksheets(3)
@@ -550,22 +550,22 @@ Public Class FinancialStatementsForm
             quarter = 4
 
         End If
-        str1 = Simulation.firm_Name(Simulation.firm_User) + vbCrLf + "Statement of Cash Flows" + vbCrLf + "For "
+        titleString = Simulation.firm_Name(Simulation.firm_User) + vbCrLf + "Statement of Cash Flows" + vbCrLf + "For "
         Select Case quarter - 1
             Case 0
-                str1 = str1 + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
+                titleString = titleString + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
             Case 1
-                str1 = str1 + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
+                titleString = titleString + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
             Case 2
-                str1 = str1 + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
+                titleString = titleString + Convert.ToString(Simulation.simulation_Year) + " Q" + Convert.ToString(quarter)
             Case 3
-                str1 = str1 + Convert.ToString(Simulation.simulation_Year - 1) + " Q" + Convert.ToString(quarter)
+                titleString = titleString + Convert.ToString(Simulation.simulation_Year - 1) + " Q" + Convert.ToString(quarter)
         End Select
 
         Dim r3 As Object = obj_Sheet.Range("A1", "A2")
         r3.columnwidth = 45
         r3.font.bold = True
-        r3.value = str1
+        r3.value = titleString
         r3 = Nothing
         obj_Sheet.Range("A2", "B51") = CashFlowStatement
     End Sub

@@ -168,8 +168,8 @@ Partial Public Class Simulation
     ''' <summary>
     ''' Maps tech levels 0 to 3 to their configured depth limits. Any other level returns 20000.
     ''' </summary>
-    Public Function ai_MaxTargetDepth(frm)
-        Select Case firm_Techlevel(frm)
+    Public Function ai_MaxTargetDepth(firm)
+        Select Case firm_Techlevel(firm)
             Case 0
                 Return maxDrillDepthTL0
             Case 1

@@ -8,88 +8,88 @@ Partial Public Class Simulation
 
     'AI settings
 
-    Public Sub initialize_User_Firm(ByVal vlu As Integer)
+    Public Sub initialize_User_Firm(ByVal firm As Integer)
 
 
 
-        ai_CashCshn(vlu) = 6000000
-        firm_Share_Price(vlu) = 0.0#
+        ai_CashCshn(firm) = 6000000
+        firm_Share_Price(firm) = 0.0#
 
 
-        firm_User = vlu
+        firm_User = firm
 
 
-        firm_Control(vlu) = 1
-        firm_Name(vlu) = NewSimulation.UserFirmName.Text
-        firm_Ticker(vlu) = NewSimulation.UserTickerSymbol.Text
-        firm_Paint_Scheme(vlu) = NewSimulation.UserPaintScheme.Text
-        firm_Cash(vlu) = start_Cash
+        firm_Control(firm) = 1
+        firm_Name(firm) = NewSimulation.UserFirmName.Text
+        firm_Ticker(firm) = NewSimulation.UserTickerSymbol.Text
+        firm_Paint_Scheme(firm) = NewSimulation.UserPaintScheme.Text
+        firm_Cash(firm) = start_Cash
         ' All starting cash is booked as common stock, so the firm starts with no debt.
-        firm_CommonStock(vlu) = firm_Cash(vlu)
+        firm_CommonStock(firm) = firm_Cash(firm)
         ' WACC starts equal to the cost of debt.
-        firm_COD(vlu) = wildCatterCOD
-        firm_WACC(vlu) = wildCatterCOD
+        firm_COD(firm) = wildCatterCOD
+        firm_WACC(firm) = wildCatterCOD
 
 
-        firm_Techlevel(vlu) = 0
+        firm_Techlevel(firm) = 0
 
-        If firm_Paint_Scheme(vlu) = "" Then firm_Paint_Scheme(vlu) = "White"
+        If firm_Paint_Scheme(firm) = "" Then firm_Paint_Scheme(firm) = "White"
 
         ' All three equity history entries are seeded with the starting cash.
-        Firm_EquityHistory(vlu, 1) = start_Cash
-        Firm_EquityHistory(vlu, 2) = start_Cash
-        Firm_EquityHistory(vlu, 3) = start_Cash
+        Firm_EquityHistory(firm, 1) = start_Cash
+        Firm_EquityHistory(firm, 2) = start_Cash
+        Firm_EquityHistory(firm, 3) = start_Cash
 
     End Sub
 
-    Public Sub initialize_AI_Firm(ByVal vlu As Integer)
+    Public Sub initialize_AI_Firm(ByVal firm As Integer)
 
         ' The AI cash cushion scales with risk appetite, for example 3 gives 3,000,000. The user
         ' firm's cushion is fixed at 6,000,000.
-        ai_RiskAppetite(vlu) = Rand(1, 5)
-        ai_CashCshn(vlu) = ai_RiskAppetite(vlu) * 1000000
-        firm_Share_Price(vlu) = 0.0#
+        ai_RiskAppetite(firm) = Rand(1, 5)
+        ai_CashCshn(firm) = ai_RiskAppetite(firm) * 1000000
+        firm_Share_Price(firm) = 0.0#
 
-        Firm_EquityHistory(vlu, 1) = start_Cash
-        Firm_EquityHistory(vlu, 2) = start_Cash
-        Firm_EquityHistory(vlu, 3) = start_Cash
+        Firm_EquityHistory(firm, 1) = start_Cash
+        Firm_EquityHistory(firm, 2) = start_Cash
+        Firm_EquityHistory(firm, 3) = start_Cash
 
 
         ' Only slots 1 to 5 get a fixed identity. Any other slot keeps its old name and ticker,
         ' and its paint scheme falls back to White below.
-        Select Case vlu
+        Select Case firm
             Case 1
-                firm_Paint_Scheme(vlu) = "White"
-                firm_Ticker(vlu) = "EFS"
-                firm_Name(vlu) = "Energy Frontiers"
+                firm_Paint_Scheme(firm) = "White"
+                firm_Ticker(firm) = "EFS"
+                firm_Name(firm) = "Energy Frontiers"
             Case 2
-                firm_Paint_Scheme(vlu) = "Grey"
-                firm_Ticker(vlu) = "VKG"
-                firm_Name(vlu) = "Viking Energy"
+                firm_Paint_Scheme(firm) = "Grey"
+                firm_Ticker(firm) = "VKG"
+                firm_Name(firm) = "Viking Energy"
             Case 3
-                firm_Paint_Scheme(vlu) = "Brown"
-                firm_Ticker(vlu) = "GOG"
-                firm_Name(vlu) = "General Oil & Gas"
+                firm_Paint_Scheme(firm) = "Brown"
+                firm_Ticker(firm) = "GOG"
+                firm_Name(firm) = "General Oil & Gas"
             Case 4
-                firm_Paint_Scheme(vlu) = "Green"
-                firm_Ticker(vlu) = "BGD"
-                firm_Name(vlu) = "Blackgold Partners"
+                firm_Paint_Scheme(firm) = "Green"
+                firm_Ticker(firm) = "BGD"
+                firm_Name(firm) = "Blackgold Partners"
             Case 5
-                firm_Paint_Scheme(vlu) = "Lilac"
-                firm_Ticker(vlu) = "STE"
-                firm_Name(vlu) = "Stronghold Energy"
+                firm_Paint_Scheme(firm) = "Lilac"
+                firm_Ticker(firm) = "STE"
+                firm_Name(firm) = "Stronghold Energy"
         End Select
 
-        firm_Cash(vlu) = start_Cash
+        firm_Cash(firm) = start_Cash
 
 
-        firm_COD(vlu) = wildCatterCOD
-        firm_WACC(vlu) = wildCatterCOD
-        firm_CommonStock(vlu) = firm_Cash(vlu)
+        firm_COD(firm) = wildCatterCOD
+        firm_WACC(firm) = wildCatterCOD
+        firm_CommonStock(firm) = firm_Cash(firm)
 
-        firm_Techlevel(vlu) = 0
+        firm_Techlevel(firm) = 0
 
-        If firm_Paint_Scheme(vlu) = "" Then firm_Paint_Scheme(vlu) = "White"
+        If firm_Paint_Scheme(firm) = "" Then firm_Paint_Scheme(firm) = "White"
     End Sub
 
     Private Sub exit_Simulation()
